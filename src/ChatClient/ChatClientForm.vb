@@ -1,0 +1,789 @@
+Imports UserNicknames
+
+Namespace ChatClient
+    Partial Public Class ChatClientForm
+
+        Public Shared StartupFolder As String = System.Windows.Forms.Application.StartupPath & "\"
+        Private UpdateMessageUrl As String = "http://updates.example/messages/1.3"
+        Private RegisteredUin As String = ""
+        Private msg_register_serial As String = "Введен регистрационный ключ, дающий неограниченное использование чата на UIN "
+        Private BezimitkaTextVKach As String = "Программа работает в демо-режиме: максимальное число зарегистрированных пользователей = 10. Для снятия этого ограничения необходимо приобрести ключ (вкладка о программе -> `Как купить`)"
+        Public IsDemoMode As Boolean = False
+        Private city_name As String = "        "
+        Private rekl_delim As String = "        "
+        Private Const User_Counts = 30
+        Dim chatter_last_param_sended As String
+        Public Moderators As List(Of String) = New List(Of String)
+        Dim temp_tim As Integer
+        Dim LASTMSGCHECKER As Byte
+        Dim LastMsgCopyChecker As Long
+        Dim last_MSG_check_id As Long
+        Dim chatter_sended_email As Boolean
+        Dim wait_answer_param As Long
+        Private update_message_shown As Boolean = False
+        Private is_loading As Boolean
+        Dim settimer_time As Date = Date.Now
+        Public Database As ADODB.Connection
+        Public WithEvents IcqClient As New Global.IcqClient.OscConnection
+        Public Contacts As New List(Of ContactRecord)
+        Public FileEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(1251)
+
+        Const CHATTER_COUNT_WAITED = 200
+        Private list_rooms_chats As New List(Of ChatRoom)
+        Public Requests As New List(Of ChatRequest)
+        Private chatter_msgs(200) As OutgoingMessage
+        Private chatter_time_on As System.TimeSpan
+        Private CHATTER_TIMER_ONLINE_beg As Long
+        Private chatter_last_online_sends As Long
+        Private chatter_timer_pinger_online As Long
+        Private chatter_lidlab_stop As Boolean
+        Private chatter_sends_now As Boolean = False
+        Private loaded_key_text As String
+        Public Counters As New List(Of Long)
+        Private current_newsender_id As Long = 0
+        Private chatter_news_cities As New List(Of String)
+        Private last_news_string As String
+        Private last_news_sended_i As DateTime
+        Private old_newsender_id As Long
+        Private last_admmsg_time As DateTime
+
+        Public Sub New()
+            InitializeComponent()
+        End Sub
+
+#Region "form load"
+
+        Private Sub ChatClientForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+            is_loading = True
+            newssend.BringToFront()
+
+            If IO.File.Exists(StartupFolder & "run_lock.lock") Then
+                Dim l_content As String
+                l_content = c.MessageCleaner.ReadFileText(StartupFolder & "run_lock.lock")
+                Select Case LCase(l_content)
+                    Case "utf8", "utf-8"
+                        FileEncoding = System.Text.Encoding.UTF8
+                    Case Else
+                        FileEncoding = System.Text.Encoding.GetEncoding(1251)
+                End Select
+                IO.File.Delete(StartupFolder & "run_lock.lock")
+            End If
+
+
+            If IO.File.Exists(StartupFolder & "bazupgrade.bzp") Then
+                Activate()
+                MsgBox("", MsgBoxStyle.Information, "")
+                Dim fstream As New IO.FileStream(StartupFolder & "bazupgrade.bzp", IO.FileMode.Open)
+                Dim fread As New IO.StreamReader(fstream, FileEncoding)
+                fread.ReadLine()
+                Dim temp_path_f As String = fread.ReadLine()
+                If Strings.Left(temp_path_f, 9) = "free_path" Then
+                    temp_path_f = c.MessageCleaner.DecryptText(Mid(temp_path_f, 10, temp_path_f.Length - 9))
+                End If
+                PasswordTextBox.Text = temp_path_f
+                text_admuin.Text = fread.ReadLine()
+                text_vikid.Text = fread.ReadLine()
+                fread.ReadLine()
+                fread.ReadLine()
+                text_msglimit.Text = fread.ReadLine()
+                text_timchat.Text = fread.ReadLine()
+                StatusComboBox.Text = fread.ReadLine()
+                text_TIMEOUT.Text = fread.ReadLine()
+                text_BasePath.Text = fread.ReadLine()
+                text_rooms_limit.Text = fread.ReadLine()
+                text_users_limit.Text = fread.ReadLine()
+                AddReklCheckBox.Checked = (Val(fread.ReadLine()) <> 0)
+                Check_cityon.Checked = (Val(fread.ReadLine()) <> 0)
+                check_antimat.Checked = (Val(fread.ReadLine()) <> 0)
+                Check_onoff.Checked = (Val(fread.ReadLine()) <> 0)
+                Check_killpust.Checked = (Val(fread.ReadLine()) <> 0)
+                check_vkill.Checked = (Val(fread.ReadLine()) <> 0)
+                fread.Close()
+                fstream.Close()
+                IO.File.Move(text_BasePath.Text, StartupFolder & "chat.mdb")
+                Activate()
+                MsgBox("Обновление до новой базы данных завершено. Можете проверить все опции после перезагрузки программы.", MsgBoxStyle.Information, "Обновление")
+                text_BasePath.Text = StartupFolder & "chat.mdb"
+                IO.File.Delete(StartupFolder & "bazupgrade.bzp")
+            End If
+            If text_BasePath.Text = "" And Not IO.File.Exists(StartupFolder & "chat.mdb") Then
+                IO.File.WriteAllBytes(StartupFolder & "chat.mdb", k.EmbeddedResources.EmptyDatabase)
+                Activate()
+                MsgBox("Распаковываем пустую базу данных... ", MsgBoxStyle.Information, "Первичный запуск")
+            End If
+            text_BasePath.Text = StartupFolder & "chat.mdb"
+
+            'путь к базе
+            Database = New ADODB.Connection
+            Database.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & text_BasePath.Text & ";", "", "", ADODB.ConnectOptionEnum.adConnectUnspecified)
+
+            If Database.State <> ADODB.ObjectStateEnum.adStateOpen Then
+                Activate()
+                MsgBox("В папке с программой не требуется наличие базы данных ACCESS. Файл chat.mdb будет создан автоматически. Если он уже был создан - в оперативной памяти хранится 0 байт по причине запрета на чтение/запись/удаление этого файла, если он лочится этой программой. Поставьте программу в исключение брандмауэра или используйте антивирус.", MsgBoxStyle.Critical, "Многократный запуск чата")
+                Application.Exit()
+                Exit Sub
+            End If
+
+            LoadStyleSheet()
+            If NicknameRegistry.IsDatabaseAvailable() Then
+                Dim adoRS As New Global.Data.RecordsetAccess(Database)
+                adoRS.Open2("SELECT * FROM `c_list`  WHERE 1 = 1 ", False)
+                While Not adoRS.EOF()
+                    Dim c_nm As String = adoRS.GetField("cb_sender")
+                    Dim c_uin As String = adoRS.GetField("cb_value")
+                    NicknameRegistry.RestoreControlText(FirstTabPage, c_nm, c_uin)
+                    NicknameRegistry.RestoreControlText(TabPage2, c_nm, c_uin)
+                    NicknameRegistry.RestoreControlText(TabPage8, c_nm, c_uin)
+                    NicknameRegistry.RestoreControlText(CommandPanel, c_nm, c_uin)
+                    NicknameRegistry.RestoreControlText(interface_box, c_nm, c_uin)
+                    NicknameRegistry.RestoreControlText(dialog_golo, c_nm, c_uin)
+                    NicknameRegistry.RestoreControlText(Group_vic, c_nm, c_uin)
+                    NicknameRegistry.RestoreControlText(group_alerts, c_nm, c_uin)
+                    adoRS.MoveNext()
+                End While
+                adoRS.Close()
+
+                adoRS.Open2("", False)
+                While Not adoRS.EOF()
+                    Dim contact As ContactRecord
+                    contact._nick = Trim(adoRS.GetField(""))
+                    contact._uin = Trim(adoRS.GetField(""))
+                    contact._comment = Trim(adoRS.GetField(""))
+                    Contacts.Add(contact)
+                    list_user_commands.Items.Add(contact._nick)
+                    adoRS.MoveNext()
+                End While
+                adoRS.Close()
+
+                adoRS.Open2("", False)
+                While Not adoRS.EOF()
+                    list_srooms.Items.Add(Trim(adoRS.GetField("")))
+                    adoRS.MoveNext()
+                End While
+                adoRS.Close()
+
+                adoRS.Open2("", False)
+                While Not adoRS.EOF()
+                    Moderators.Add(Trim(adoRS.GetField("")))
+                    adoRS.MoveNext()
+                End While
+                adoRS.Close()
+
+                adoRS.Open2("", False)
+                While Not adoRS.EOF()
+                    list_votes.Items.Add(Trim(adoRS.GetField("")))
+                    Counters.Add(CLng(adoRS.GetField("")))
+                    adoRS.MoveNext()
+                End While
+                adoRS.Close()
+                adoRS = Nothing
+            Else
+                NicknameRegistry.CreateDatabase()
+            End If
+
+            If Val(NicknameRegistry.GetSettingValue("")) < 3 Then
+                NicknameRegistry.UpgradeToVersion3()
+            End If
+            If CDbl(NicknameRegistry.GetSettingValue("")) < 4 Then
+                NicknameRegistry.UpgradeToVersion4()
+            End If
+            If CDbl(NicknameRegistry.GetSettingValue("")) < 5 Then
+                NicknameRegistry.UpgradeToVersion5()
+            End If
+
+            LoadUsersFilter()
+
+            If IO.File.Exists(StartupFolder & "mysend.pre") Then
+                Dim fstream As New IO.FileStream(StartupFolder & "mysend.pre", IO.FileMode.Open)
+                Dim fread As New IO.StreamReader(fstream, FileEncoding)
+                cmd_ban.Text = fread.ReadLine()
+                cmd_exit.Text = fread.ReadLine()
+                cmd_go.Text = fread.ReadLine()
+                cmd_help.Text = fread.ReadLine()
+                cmd_kik.Text = fread.ReadLine()
+                cmd_read_info.Text = fread.ReadLine()
+                cmd_reg.Text = fread.ReadLine()
+                cmd_rename.Text = fread.ReadLine()
+                cmd_room_create.Text = fread.ReadLine()
+                cmd_room_go.Text = fread.ReadLine()
+                cmd_rules.Text = fread.ReadLine()
+                cmd_set_info.Text = fread.ReadLine()
+                cmd_setcity.Text = fread.ReadLine()
+                cmd_sup.Text = fread.ReadLine()
+                cmd_users_all.Text = fread.ReadLine()
+                cmd_users_room.Text = fread.ReadLine()
+                text_topl.Text = fread.ReadLine()
+                cmd_top.Text = fread.ReadLine()
+                cmd_stat.Text = fread.ReadLine()
+                fread.Close()
+                fstream.Close()
+                IO.File.Delete(StartupFolder & "mysend.pre")
+            End If
+
+
+            If IO.File.Exists(StartupFolder & "myusers.txt") Then
+                Dim fstream As New IO.FileStream(StartupFolder & "myusers.txt", IO.FileMode.Open)
+                Dim fread As New IO.StreamReader(fstream, FileEncoding)
+
+                While Not fread.EndOfStream
+                    Dim uin_add As ContactRecord
+                    uin_add._nick = fread.ReadLine()
+                    uin_add._uin = fread.ReadLine()
+                    uin_add._comment = fread.ReadLine()
+                    Contacts.Add(uin_add)
+
+                    list_user_commands.Items.Add(uin_add._nick)
+
+                End While
+                fread.Close()
+                fstream.Close()
+                IO.File.Delete(StartupFolder & "myusers.txt")
+            End If
+
+
+            If IO.File.Exists(StartupFolder & "mymoders.txt") Then
+                Dim fstream As New IO.FileStream(StartupFolder & "mymoders.txt", IO.FileMode.Open)
+                Dim fread As New IO.StreamReader(fstream, FileEncoding)
+                Dim load_string As String
+                While Not fread.EndOfStream
+                    load_string = fread.ReadLine()
+                    If load_string <> "" Then Moderators.Add(load_string)
+                End While
+                fread.Close()
+                fstream.Close()
+                IO.File.Delete(StartupFolder & "mymoders.txt")
+
+            End If
+
+            If IO.File.Exists(StartupFolder & "sru_body.txt") Then
+                Dim fstream As New IO.FileStream(StartupFolder & "sru_body.txt", IO.FileMode.Open)
+                Dim fread As New IO.StreamReader(fstream, FileEncoding)
+
+
+                While Not fread.EndOfStream
+                    Dim load_string As String
+                    load_string = fread.ReadLine()
+                    If load_string <> "" Then list_srooms.Items.Add(load_string)
+                End While
+                fread.Close()
+                fstream.Close()
+                IO.File.Delete(StartupFolder & "sru_body.txt")
+            End If
+
+            If IO.File.Exists(StartupFolder & "mys_k.dll") Then
+                loaded_key_text = c.MessageCleaner.ReadFileText(StartupFolder & "mys_k.dll")
+                NicknameRegistry.SetStoredValue("", loaded_key_text)
+                IO.File.Delete(StartupFolder & "mys_k.dll")
+            End If
+
+            If IO.File.Exists(StartupFolder & "sru_chat_upds.txt") Then
+                NicknameRegistry.SetStoredValue("", IO.File.ReadAllText(StartupFolder & "sru_chat_upds.txt", FileEncoding))
+                IO.File.Delete(StartupFolder & "sru_chat_upds.txt")
+            End If
+
+            If IO.File.Exists(StartupFolder & "sru_mats.txt") Then
+                NicknameRegistry.SetStoredValue("", IO.File.ReadAllText(StartupFolder & "sru_mats.txt", FileEncoding))
+                IO.File.Delete(StartupFolder & "sru_mats.txt")
+            End If
+            If IO.File.Exists(StartupFolder & "sru_bases.txt") Then
+                NicknameRegistry.SetStoredValue("", IO.File.ReadAllText(StartupFolder & "sru_bases.txt", FileEncoding))
+                IO.File.Delete(StartupFolder & "sru_bases.txt")
+            End If
+
+            If NicknameRegistry.GetStoredValue("") = "" Then NicknameRegistry.SetStoredValue("", "")
+            If NicknameRegistry.GetStoredValue("") = "" Then LoadDefaultSettings()
+            If NicknameRegistry.GetStoredValue("") = "" Then NicknameRegistry.SetStoredValue("", "")
+            If NicknameRegistry.GetStoredValue("") = "" Then NicknameRegistry.SetStoredValue("", "")
+
+            If IO.File.Exists(StartupFolder & "users_ch_data.txt") Then
+                Dim fstream As New IO.FileStream(StartupFolder & "users_ch_data.txt", IO.FileMode.Open)
+                Dim fread As New IO.StreamReader(fstream, FileEncoding)
+                TextBox1.Text = fread.ReadLine()
+                TextBox2.Text = fread.ReadLine()
+                TextBox3.Text = fread.ReadLine()
+                TextBox4.Text = fread.ReadLine()
+                TextBox5.Text = fread.ReadLine()
+                TextBox6.Text = fread.ReadLine()
+                TextBox7.Text = fread.ReadLine()
+                TextBox8.Text = fread.ReadLine()
+                TextBox9.Text = fread.ReadLine()
+                TextBox10.Text = fread.ReadLine()
+                TextBox11.Text = fread.ReadLine()
+                TextBox12.Text = fread.ReadLine()
+                TextBox13.Text = fread.ReadLine()
+                TextBox14.Text = fread.ReadLine()
+                TextBox15.Text = fread.ReadLine()
+                TextBox16.Text = fread.ReadLine()
+                TextBox17.Text = fread.ReadLine()
+                TextBox18.Text = fread.ReadLine()
+                TextBox19.Text = fread.ReadLine()
+                TextBox20.Text = fread.ReadLine()
+                TextBox21.Text = fread.ReadLine()
+                TextBox22.Text = fread.ReadLine()
+                TextBox23.Text = fread.ReadLine()
+                TextBox24.Text = fread.ReadLine()
+                TextBox25.Text = fread.ReadLine()
+                TextBox26.Text = fread.ReadLine()
+                TextBox27.Text = fread.ReadLine()
+                TextBox28.Text = fread.ReadLine()
+                TextBox29.Text = fread.ReadLine()
+                TextBox30.Text = fread.ReadLine()
+                TextBox31.Text = fread.ReadLine()
+                TextBox32.Text = fread.ReadLine()
+                TextBox33.Text = fread.ReadLine()
+                TextBox34.Text = fread.ReadLine()
+                TextBox35.Text = fread.ReadLine()
+                TextBox36.Text = fread.ReadLine()
+                TextBox37.Text = fread.ReadLine()
+                TextBox38.Text = fread.ReadLine()
+                TextBox39.Text = fread.ReadLine()
+                TextBox40.Text = fread.ReadLine()
+                TextBox41.Text = fread.ReadLine()
+                TextBox42.Text = fread.ReadLine()
+                TextBox43.Text = fread.ReadLine()
+                TextBox44.Text = fread.ReadLine()
+                TextBox45.Text = fread.ReadLine()
+                TextBox46.Text = fread.ReadLine()
+                TextBox47.Text = fread.ReadLine()
+                TextBox48.Text = fread.ReadLine()
+                TextBox49.Text = fread.ReadLine()
+                TextBox50.Text = fread.ReadLine()
+                TextBox51.Text = fread.ReadLine()
+                TextBox52.Text = fread.ReadLine()
+                TextBox53.Text = fread.ReadLine()
+                TextBox54.Text = fread.ReadLine()
+                TextBox55.Text = fread.ReadLine()
+                TextBox56.Text = fread.ReadLine()
+                TextBox57.Text = fread.ReadLine()
+                TextBox58.Text = fread.ReadLine()
+                TextBox59.Text = fread.ReadLine()
+                TextBox60.Text = fread.ReadLine()
+                TextBox61.Text = fread.ReadLine()
+                TextBox62.Text = fread.ReadLine()
+                TextBox63.Text = fread.ReadLine()
+                TextBox64.Text = fread.ReadLine()
+                TextBox65.Text = fread.ReadLine()
+                TextBox66.Text = fread.ReadLine()
+                TextBox67.Text = fread.ReadLine()
+                TextBox68.Text = fread.ReadLine()
+                TextBox69.Text = fread.ReadLine()
+                TextBox70.Text = fread.ReadLine()
+                TextBox71.Text = fread.ReadLine()
+                TextBox72.Text = fread.ReadLine()
+                TextBox73.Text = fread.ReadLine()
+                TextBox74.Text = fread.ReadLine()
+                TextBox75.Text = fread.ReadLine()
+                TextBox76.Text = fread.ReadLine()
+                fread.Close()
+                fstream.Close()
+                IO.File.Delete(StartupFolder & "users_ch_data.txt")
+            End If
+
+            If StatusComboBox.Text = "" Then StatusComboBox.Text = ""
+
+            Dim onlin_ver As String = ""
+
+            If c.MessageCleaner.FetchMessage(UpdateMessageUrl, onlin_ver) And Not Command() = "" Then
+                If onlin_ver.Length <> 0 Then
+                    Activate()
+                    MsgBox(onlin_ver)
+                    update_message_shown = True
+                End If
+            End If
+
+
+            If Command() = "" Then
+
+                GoOnline()
+
+                HideToTray()
+
+            Else
+
+                Activate()
+
+            End If
+
+            If IO.File.Exists(StartupFolder & "costs.txt") Then
+                Dim orig_serial As String = Trim(IO.File.ReadAllText(StartupFolder & "costs.txt"))
+                If c.MessageCleaner.IsValidSerial(orig_serial) Then
+                    Dim templs As String = ""
+                    RegisteredUin = c.MessageCleaner.DecodeSerial(orig_serial, templs, templs)
+                    label_license.Text = msg_register_serial & RegisteredUin
+                Else
+                    MsgBox("Программа удалила недействительный файл с регистрационным ключём")
+                    label_license.Text = BezimitkaTextVKach
+                End If
+            Else
+                label_license.Text = BezimitkaTextVKach
+            End If
+
+            RefreshCounters()
+
+            is_loading = False
+
+        End Sub
+
+        Private Sub ChatClientForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+            NicknameRegistry.SaveControls(FirstTabPage)
+            NicknameRegistry.SaveControls(TabPage2)
+            NicknameRegistry.SaveControls(TabPage8)
+            NicknameRegistry.SaveControls(CommandPanel)
+            NicknameRegistry.SaveControls(interface_box)
+            NicknameRegistry.SaveControls(dialog_golo)
+            NicknameRegistry.SaveControls(Group_vic)
+            NicknameRegistry.SaveControls(group_alerts)
+
+            Dim save_i As Long
+            Dim adoRS As Global.Data.RecordsetAccess
+            Database.Execute("")
+            adoRS = New Global.Data.RecordsetAccess(Database)
+            adoRS.Open2("", True)
+            For save_i = 0 To Contacts.Count - 1
+                adoRS.AddNew()
+                adoRS.SetField("", Contacts(CInt(save_i))._nick)
+                adoRS.SetField("", Contacts(CInt(save_i))._uin)
+                adoRS.SetField("", Contacts(CInt(save_i))._comment)
+                adoRS.Update()
+            Next
+            adoRS.Close()
+
+            Database.Execute("")
+            adoRS.Open2("", True)
+            For save_i = 0 To list_srooms.Items.Count - 1
+                adoRS.AddNew()
+                adoRS.SetField("", list_srooms.Items(CInt(save_i)))
+                adoRS.Update()
+            Next
+            adoRS.Close()
+
+            Database.Execute("")
+            adoRS.Open2("", True)
+            For save_i = 0 To Moderators.Count - 1
+                adoRS.AddNew()
+                adoRS.SetField("", Moderators(CInt(save_i)))
+                adoRS.Update()
+            Next
+            adoRS.Close()
+
+            Database.Execute("")
+            adoRS.Open2("", True)
+            For save_i = 0 To list_votes.Items.Count - 1
+                adoRS.AddNew()
+                adoRS.SetField("", save_i + 1)
+                adoRS.SetField("", list_votes.Items(CInt(save_i)))
+                adoRS.SetField("", Counters(CInt(save_i)))
+                adoRS.Update()
+            Next
+            adoRS.Close()
+            adoRS = Nothing
+
+            Database.Close()
+            Database = Nothing
+            Application.Exit()
+        End Sub
+#End Region
+
+#Region "connection"
+        Public Sub Disconnect(Optional ByVal dont_trace As Boolean = False)
+            If Not dont_trace Then
+                WriteTrace("")
+            End If
+            IcqClient.Disconnect()
+            list_rooms_chats.Clear()
+            Requests.Clear()
+            list_rooms.Items.Clear()
+            chatter_sends_now = False
+            butt_online.Enabled = True
+            butt_offline.Enabled = False
+        End Sub
+
+        Private Function GetStatusByName(ByVal txt As String) As Global.IcqClient.OscConnection.UserStatus
+            Dim status As Global.IcqClient.OscConnection.UserStatus
+            Select Case txt
+                Case ""
+                    Return Global.IcqClient.OscConnection.UserStatus.Online
+                Case ""
+                    Return Global.IcqClient.OscConnection.UserStatus.FreeForChat
+                Case ""
+                    Return Global.IcqClient.OscConnection.UserStatus.Evil
+                Case ""
+                    Return Global.IcqClient.OscConnection.UserStatus.Depression
+                Case ""
+                    Return Global.IcqClient.OscConnection.UserStatus.AtHome
+                Case ""
+                    Return Global.IcqClient.OscConnection.UserStatus.AtWork
+                Case ""
+                    Return Global.IcqClient.OscConnection.UserStatus.Lunch
+                Case ""
+                    Return Global.IcqClient.OscConnection.UserStatus.Away
+                Case ""
+                    Return Global.IcqClient.OscConnection.UserStatus.NotAvailable
+                Case ""
+                    Return Global.IcqClient.OscConnection.UserStatus.Occupied
+                Case ""
+                    Return Global.IcqClient.OscConnection.UserStatus.DoNotDisturb
+            End Select
+            Return status
+        End Function
+#End Region
+
+#Region "NEW functions"
+        Private Sub SetModerator(ByVal nick As String, ByVal moder As Boolean)
+            Dim adoRS As New Global.Data.RecordsetAccess(Database)
+            adoRS.Open2("SELECT * FROM `c_list`  WHERE `cb_sender` = '" & Replace(nick, "'", "''") & "' ", True)
+            If Not adoRS.EOF Then
+                adoRS.SetFieldValue("cb_moder", moder)
+            End If
+            adoRS.Update()
+            adoRS.Close()
+            adoRS = Nothing
+        End Sub
+
+#End Region
+#Region "inserts"
+        Public Sub QueueMessage(ByVal msg As OutgoingMessage)
+            Dim i_msg As Integer
+            For i_msg = CHATTER_COUNT_WAITED To 2 Step -1
+                chatter_msgs(i_msg) = chatter_msgs(i_msg - 1)
+            Next
+            chatter_msgs(1) = msg
+        End Sub
+
+        Public Function GetQueueFillPercent() As Byte
+            Dim sended_now As UShort = 0
+            Dim if_sended_i As UShort
+
+            For if_sended_i = 1 To 200
+                If chatter_msgs(if_sended_i)._uin <> "" Then
+                    sended_now = sended_now + 1
+                End If
+            Next
+            Return CByte(sended_now * 100 / 200)
+
+        End Function
+
+        Public Sub RejectRequest(ByVal _uid As Integer, ByVal subj As String, Optional ByVal showinch As Boolean = True)
+            SendMessageChunked(TextBox44.Text & " " & subj, Requests(_uid)._uin, True)
+            If showinch Then
+                BroadcastMessage(TextBox43.Text & " " & NicknameRegistry.GetNickByUin(Requests(_uid)._uin) & " " & Requests(_uid)._uin & " " & TextBox41.Text & " " & subj)
+            End If
+            Requests.RemoveAt(_uid)
+        End Sub
+
+        Private Sub AddRoomMessage(ByVal _rid As Integer, ByVal _msg As String, ByVal _uin As String)
+            Dim ir As Integer
+            For ir = 0 To 29
+                list_rooms_chats(_rid)._messages(ir) = list_rooms_chats(_rid)._messages(ir + 1)
+            Next
+            Dim MSGx As RoomMessage
+            MSGx._messageId = list_rooms_chats(_rid)._messages(User_Counts)._messageId + 1
+            MSGx._timestamp = Date.Now
+            MSGx._text = _msg
+            MSGx._uin = _uin
+            list_rooms_chats(_rid)._messages(User_Counts) = MSGx
+        End Sub
+
+#End Region
+
+
+#Region "get/find"
+        Private Function get_rooms_all_msg() As String
+            Dim all_msg_string As String = TextBox42.Text & vbCrLf
+            Dim ii As Integer
+
+            For ii = 0 To list_rooms_chats.Count - 1
+                all_msg_string = all_msg_string & vbCrLf & list_rooms_chats(ii)._name & " "
+                all_msg_string = all_msg_string & GetLastRoomMessage(ii) & vbCrLf
+
+            Next
+            all_msg_string = all_msg_string & TextBox40.Text & " " & list_rooms_chats.Count & " " & TextBox39.Text & " " & Requests.Count
+            Return all_msg_string
+
+        End Function
+
+        Private Function FindRequestIndex(ByVal _uin As String) As Integer
+            Dim found_index As Integer = -1
+            _uin = Trim(_uin)
+            Dim ir As Integer
+            For ir = 0 To Requests.Count - 1
+                If Requests(ir)._uin = _uin Then
+                    found_index = ir
+                    Exit For
+                End If
+            Next
+            Return found_index
+        End Function
+
+        Public Sub SendMessageChunked(ByVal ans As String, ByVal _uin As String, Optional ByVal addrekl As Boolean = True)
+            If ans = "" Or _uin = "" Then Return
+            If addrekl And AddReklCheckBox.Checked Then
+                ans = ans & "" & NicknameRegistry.GetStoredValue("")
+            End If
+            Dim temp As String
+            Dim temp_part As Long
+            Dim msg As OutgoingMessage
+            If ans.Length <= 1250 Then
+                msg._uin = _uin
+                msg._text = ans
+                QueueMessage(msg)
+                Return
+            End If
+            temp_part = 0
+            Do
+                temp_part = CLng(IIf(ans.Length > 1250, 1250, ans.Length))
+                temp = Strings.Left(ans, CInt(temp_part))
+                ans = Strings.Right(ans, CInt(ans.Length - temp_part))
+                msg._uin = _uin
+                msg._text = temp
+                QueueMessage(msg)
+            Loop While ans.Length <> 0
+        End Sub
+
+        Private Sub SiteLinkLabel_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles SiteLinkLabel.LinkClicked
+            SiteLinkLabel.Links(0).LinkData = ""
+            System.Diagnostics.Process.Start(e.Link.LinkData.ToString())
+        End Sub
+
+        Private Sub TrayIcon_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TrayIcon.MouseClick
+            Me.Show()
+            TrayIcon.Visible = False
+        End Sub
+
+#End Region
+
+
+#Region "upd PHP"
+        Public Sub IncrementCounter(ByVal id As Long)
+
+            Counters(CInt(id - 1)) = Counters(CInt(id - 1)) + 1
+            RefreshCounters()
+
+        End Sub
+#End Region
+
+#Region "inserts"
+        Private Sub AddWeapon(ByVal _uin As String, ByVal weapon_name As String, ByVal weapon_count As Long, ByVal weapon_price As Long)
+            Try
+                Dim adoRS_ID As ADODB.Recordset
+                adoRS_ID = New ADODB.Recordset
+
+                Dim room_max_id As Long = 0
+                adoRS_ID.Open("SELECT max(`id`) from `deals` ", Database)
+                Try
+                    room_max_id = adoRS_ID.Fields("Expr1000").Value
+                Catch ex As Exception
+                    room_max_id = 0
+                End Try
+                adoRS_ID.Close()
+
+                Dim adoRS_member As ADODB.Recordset
+                adoRS_member = New ADODB.Recordset
+                adoRS_member.Open("SELECT * from `deals` " & " Where `uin` = '" & Replace(_uin, "'", "''") & "' And `ware` = '" & Replace(weapon_name, "'", "''") & "' ", Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+
+                If adoRS_member.EOF() Then
+                    adoRS_member.AddNew()
+                    adoRS_member.Fields("id").Value = room_max_id + 1
+                    adoRS_member.Fields("uin").Value = _uin
+                    adoRS_member.Fields("ware").Value = weapon_name
+                    adoRS_member.Fields("count").Value = weapon_count
+                    adoRS_member.Update()
+                Else
+                    Dim tmp_count As Long = adoRS_member.Fields("count").Value
+                    adoRS_member.Fields("count").Value = tmp_count + weapon_count
+                    adoRS_member.Update()
+                End If
+
+                adoRS_member.Close()
+
+                Dim _uin_balance As Long = NicknameRegistry.ReadUserLong(_uin)
+                NicknameRegistry.SetUserRating(_uin, _uin_balance - weapon_price)
+            Catch ex As Exception
+
+            End Try
+        End Sub
+#End Region
+
+#Region "check weapons"
+
+        Private Function HasWeapon(ByVal _uin As String, ByVal weapon_name As String) As Boolean
+            Try
+                HasWeapon = False
+                Dim adoRS_member As ADODB.Recordset
+                adoRS_member = New ADODB.Recordset
+                adoRS_member.Open("SELECT * from `deals` " & " Where `uin` = '" & Replace(_uin, "'", "''") & "' And `ware` = '" & Replace(weapon_name, "'", "''") & "' ", Database)
+                If Not adoRS_member.EOF Then
+                    If adoRS_member.Fields("count").Value > 0 Then HasWeapon = True
+                End If
+                adoRS_member.Close()
+
+            Catch ex As Exception
+
+            End Try
+
+        End Function
+
+#End Region
+
+#Region "types"
+        Public Structure ChatRoom
+            Public _name As String
+            Public _messages() As RoomMessage
+            Public _isFixed As Boolean
+
+            Public Sub New(ByVal _name As String, ByVal _fixed As Boolean)
+                Me._name = _name
+                ReDim _messages(30)
+                _isFixed = _fixed
+
+            End Sub
+        End Structure
+
+        Public Structure OutgoingMessage
+            Public _uin As String
+            Public _text As String
+
+            Public Sub New(ByVal _uin As String, ByVal _msg As String)
+                Me._uin = _uin
+                _text = _msg
+            End Sub
+        End Structure
+
+        Public Structure ChatRequest
+            Public _requestTime As DateTime
+            Public _uin As String
+            Public _roomId As Int32
+            Public _pendingCount As Long
+
+            Public Sub New(ByVal _uin As String, ByVal _room_id As Integer)
+                _requestTime = Date.Now
+                Me._uin = _uin
+
+                _roomId = _room_id
+                _pendingCount = 0
+
+            End Sub
+        End Structure
+
+        Public Structure RoomMessage
+            Public _messageId As Long 'ID
+            Public _timestamp As DateTime 'Время
+            Public _text As String 'Сообщение
+            Public _uin As String 'UIN
+        End Structure
+
+        Public Delegate Sub MessageHandler(ByVal MSG As String)
+
+        Public Structure ContactRecord
+            Public _nick As String
+            Public _uin As String
+            Public _comment As String
+        End Structure
+
+        Public Delegate Sub ActionHandler()
+        Public Delegate Sub NotifyHandler()
+        Public Delegate Sub UinMessageHandler(ByVal UIN As String, ByVal MSG As String)
+#End Region
+
+    End Class
+End Namespace
