@@ -72,7 +72,7 @@ Namespace ChatClient
 
             If IO.File.Exists(StartupFolder & "bazupgrade.bzp") Then
                 Activate()
-                MsgBox("", MsgBoxStyle.Information, "")
+                MsgBox("Найден файл обновления. Сейчас настройки и база данных будут перенесены в новую базу данных.", MsgBoxStyle.Information, "Обновление")
                 Dim fstream As New IO.FileStream(StartupFolder & "bazupgrade.bzp", IO.FileMode.Open)
                 Dim fread As New IO.StreamReader(fstream, FileEncoding)
                 fread.ReadLine()
@@ -143,36 +143,36 @@ Namespace ChatClient
                 End While
                 adoRS.Close()
 
-                adoRS.Open2("", False)
+                adoRS.Open2("SELECT * FROM `c_cmds`", False)
                 While Not adoRS.EOF()
                     Dim contact As ContactRecord
-                    contact._nick = Trim(adoRS.GetField(""))
-                    contact._uin = Trim(adoRS.GetField(""))
-                    contact._comment = Trim(adoRS.GetField(""))
+                    contact._nick = Trim(adoRS.GetField("nick"))
+                    contact._uin = Trim(adoRS.GetField("uin"))
+                    contact._comment = Trim(adoRS.GetField("comment"))
                     Contacts.Add(contact)
                     list_user_commands.Items.Add(contact._nick)
                     adoRS.MoveNext()
                 End While
                 adoRS.Close()
 
-                adoRS.Open2("", False)
+                adoRS.Open2("SELECT * FROM `c_rooms`", False)
                 While Not adoRS.EOF()
-                    list_srooms.Items.Add(Trim(adoRS.GetField("")))
+                    list_srooms.Items.Add(Trim(adoRS.GetField("room")))
                     adoRS.MoveNext()
                 End While
                 adoRS.Close()
 
-                adoRS.Open2("", False)
+                adoRS.Open2("SELECT * FROM `c_moders`", False)
                 While Not adoRS.EOF()
-                    Moderators.Add(Trim(adoRS.GetField("")))
+                    Moderators.Add(Trim(adoRS.GetField("moder")))
                     adoRS.MoveNext()
                 End While
                 adoRS.Close()
 
-                adoRS.Open2("", False)
+                adoRS.Open2("SELECT * FROM `c_votes` ORDER BY `vote_id`", False)
                 While Not adoRS.EOF()
-                    list_votes.Items.Add(Trim(adoRS.GetField("")))
-                    Counters.Add(CLng(adoRS.GetField("")))
+                    list_votes.Items.Add(Trim(adoRS.GetField("vote_name")))
+                    Counters.Add(CLng(adoRS.GetField("vote_count")))
                     adoRS.MoveNext()
                 End While
                 adoRS.Close()
@@ -181,13 +181,13 @@ Namespace ChatClient
                 NicknameRegistry.CreateDatabase()
             End If
 
-            If Val(NicknameRegistry.GetSettingValue("")) < 3 Then
+            If Val(NicknameRegistry.GetStoredValue("db_version")) < 3 Then
                 NicknameRegistry.UpgradeToVersion3()
             End If
-            If CDbl(NicknameRegistry.GetSettingValue("")) < 4 Then
+            If CDbl(NicknameRegistry.GetStoredValue("db_version")) < 4 Then
                 NicknameRegistry.UpgradeToVersion4()
             End If
-            If CDbl(NicknameRegistry.GetSettingValue("")) < 5 Then
+            If CDbl(NicknameRegistry.GetStoredValue("db_version")) < 5 Then
                 NicknameRegistry.UpgradeToVersion5()
             End If
 
@@ -272,28 +272,28 @@ Namespace ChatClient
 
             If IO.File.Exists(StartupFolder & "mys_k.dll") Then
                 loaded_key_text = c.MessageCleaner.ReadFileText(StartupFolder & "mys_k.dll")
-                NicknameRegistry.SetStoredValue("", loaded_key_text)
+                NicknameRegistry.SetStoredValue("key", loaded_key_text)
                 IO.File.Delete(StartupFolder & "mys_k.dll")
             End If
 
             If IO.File.Exists(StartupFolder & "sru_chat_upds.txt") Then
-                NicknameRegistry.SetStoredValue("", IO.File.ReadAllText(StartupFolder & "sru_chat_upds.txt", FileEncoding))
+                NicknameRegistry.SetStoredValue("upds", IO.File.ReadAllText(StartupFolder & "sru_chat_upds.txt", FileEncoding))
                 IO.File.Delete(StartupFolder & "sru_chat_upds.txt")
             End If
 
             If IO.File.Exists(StartupFolder & "sru_mats.txt") Then
-                NicknameRegistry.SetStoredValue("", IO.File.ReadAllText(StartupFolder & "sru_mats.txt", FileEncoding))
+                NicknameRegistry.SetStoredValue("mats", IO.File.ReadAllText(StartupFolder & "sru_mats.txt", FileEncoding))
                 IO.File.Delete(StartupFolder & "sru_mats.txt")
             End If
             If IO.File.Exists(StartupFolder & "sru_bases.txt") Then
-                NicknameRegistry.SetStoredValue("", IO.File.ReadAllText(StartupFolder & "sru_bases.txt", FileEncoding))
+                NicknameRegistry.SetStoredValue("bases", IO.File.ReadAllText(StartupFolder & "sru_bases.txt", FileEncoding))
                 IO.File.Delete(StartupFolder & "sru_bases.txt")
             End If
 
-            If NicknameRegistry.GetStoredValue("") = "" Then NicknameRegistry.SetStoredValue("", "")
-            If NicknameRegistry.GetStoredValue("") = "" Then LoadDefaultSettings()
-            If NicknameRegistry.GetStoredValue("") = "" Then NicknameRegistry.SetStoredValue("", "")
-            If NicknameRegistry.GetStoredValue("") = "" Then NicknameRegistry.SetStoredValue("", "")
+            If NicknameRegistry.GetStoredValue("rekl") = "" Then NicknameRegistry.SetStoredValue("rekl", "Заходите в наш чат в ICQ и приглашайте друзей!")
+            If NicknameRegistry.GetStoredValue("defaults") = "" Then LoadDefaultSettings()
+            If NicknameRegistry.GetStoredValue("mats") = "" Then NicknameRegistry.SetStoredValue("mats", "дурак" & vbCrLf & "идиот" & vbCrLf & "козел")
+            If NicknameRegistry.GetStoredValue("upds") = "" Then NicknameRegistry.SetStoredValue("upds", "Обновлений пока нет.")
 
             If IO.File.Exists(StartupFolder & "users_ch_data.txt") Then
                 Dim fstream As New IO.FileStream(StartupFolder & "users_ch_data.txt", IO.FileMode.Open)
@@ -379,7 +379,7 @@ Namespace ChatClient
                 IO.File.Delete(StartupFolder & "users_ch_data.txt")
             End If
 
-            If StatusComboBox.Text = "" Then StatusComboBox.Text = ""
+            If StatusComboBox.Text = "" Then StatusComboBox.Text = "В сети"
 
             Dim onlin_ver As String = ""
 
@@ -436,43 +436,43 @@ Namespace ChatClient
 
             Dim save_i As Long
             Dim adoRS As Global.Data.RecordsetAccess
-            Database.Execute("")
+            Database.Execute("DELETE FROM `c_cmds`")
             adoRS = New Global.Data.RecordsetAccess(Database)
-            adoRS.Open2("", True)
+            adoRS.Open2("SELECT * FROM `c_cmds`", True)
             For save_i = 0 To Contacts.Count - 1
                 adoRS.AddNew()
-                adoRS.SetField("", Contacts(CInt(save_i))._nick)
-                adoRS.SetField("", Contacts(CInt(save_i))._uin)
-                adoRS.SetField("", Contacts(CInt(save_i))._comment)
+                adoRS.SetField("nick", Contacts(CInt(save_i))._nick)
+                adoRS.SetField("uin", Contacts(CInt(save_i))._uin)
+                adoRS.SetField("comment", Contacts(CInt(save_i))._comment)
                 adoRS.Update()
             Next
             adoRS.Close()
 
-            Database.Execute("")
-            adoRS.Open2("", True)
+            Database.Execute("DELETE FROM `c_rooms`")
+            adoRS.Open2("SELECT * FROM `c_rooms`", True)
             For save_i = 0 To list_srooms.Items.Count - 1
                 adoRS.AddNew()
-                adoRS.SetField("", list_srooms.Items(CInt(save_i)))
+                adoRS.SetField("room", list_srooms.Items(CInt(save_i)))
                 adoRS.Update()
             Next
             adoRS.Close()
 
-            Database.Execute("")
-            adoRS.Open2("", True)
+            Database.Execute("DELETE FROM `c_moders`")
+            adoRS.Open2("SELECT * FROM `c_moders`", True)
             For save_i = 0 To Moderators.Count - 1
                 adoRS.AddNew()
-                adoRS.SetField("", Moderators(CInt(save_i)))
+                adoRS.SetField("moder", Moderators(CInt(save_i)))
                 adoRS.Update()
             Next
             adoRS.Close()
 
-            Database.Execute("")
-            adoRS.Open2("", True)
+            Database.Execute("DELETE FROM `c_votes`")
+            adoRS.Open2("SELECT * FROM `c_votes`", True)
             For save_i = 0 To list_votes.Items.Count - 1
                 adoRS.AddNew()
-                adoRS.SetField("", save_i + 1)
-                adoRS.SetField("", list_votes.Items(CInt(save_i)))
-                adoRS.SetField("", Counters(CInt(save_i)))
+                adoRS.SetField("vote_id", save_i + 1)
+                adoRS.SetField("vote_name", list_votes.Items(CInt(save_i)))
+                adoRS.SetField("vote_count", Counters(CInt(save_i)))
                 adoRS.Update()
             Next
             adoRS.Close()
@@ -487,7 +487,7 @@ Namespace ChatClient
 #Region "connection"
         Public Sub Disconnect(Optional ByVal dont_trace As Boolean = False)
             If Not dont_trace Then
-                WriteTrace("")
+                WriteTrace("Отключение от сервера")
             End If
             IcqClient.Disconnect()
             list_rooms_chats.Clear()
@@ -498,34 +498,211 @@ Namespace ChatClient
             butt_offline.Enabled = False
         End Sub
 
+        Public Sub GoOnline()
+            IcqClient.Uin = Trim(text_UIN.Text)
+            IcqClient.Password = PasswordTextBox.Text
+            If Environment.GetEnvironmentVariable("ICQ_SERVER") <> "" Then IcqClient.Server = Environment.GetEnvironmentVariable("ICQ_SERVER")
+            IcqClient.SignOn(GetStatusByName(StatusComboBox.Text))
+            butt_online.Enabled = False
+            butt_offline.Enabled = True
+            chatter_sends_now = True
+        End Sub
+
+        Private Sub IcqClient_ContactMessageReceived(ByVal uin As String, ByVal message As String) Handles IcqClient.ContactMessageReceived
+            WriteTrace(uin & ": " & message)
+        End Sub
+
+        Private Sub IcqClient_ErrorOccurred(ByVal Description As String) Handles IcqClient.ErrorOccurred
+            WriteTrace(Description)
+        End Sub
+
+        Private Sub IcqClient_LoggedOut() Handles IcqClient.LoggedOut
+            Disconnect()
+        End Sub
+
+        Private Sub SenderTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SenderTimer.Tick
+            If Not chatter_sends_now Then Return
+            Dim i_msg As Integer
+            ' the oldest message stands last
+            For i_msg = CHATTER_COUNT_WAITED To 1 Step -1
+                If chatter_msgs(i_msg)._uin <> "" Then
+                    IcqClient.SendMessage(chatter_msgs(i_msg)._uin, chatter_msgs(i_msg)._text)
+                    chatter_msgs(i_msg) = New OutgoingMessage
+                    Exit For
+                End If
+            Next
+        End Sub
+
+        Private Sub butt_online_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butt_online.Click
+            GoOnline()
+        End Sub
+
+        Private Sub butt_offline_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butt_offline.Click
+            Disconnect()
+        End Sub
+
         Private Function GetStatusByName(ByVal txt As String) As Global.IcqClient.OscConnection.UserStatus
             Dim status As Global.IcqClient.OscConnection.UserStatus
             Select Case txt
-                Case ""
+                Case "В сети"
                     Return Global.IcqClient.OscConnection.UserStatus.Online
-                Case ""
+                Case "Готов поболтать"
                     Return Global.IcqClient.OscConnection.UserStatus.FreeForChat
-                Case ""
+                Case "Злой"
                     Return Global.IcqClient.OscConnection.UserStatus.Evil
-                Case ""
+                Case "Депрессия"
                     Return Global.IcqClient.OscConnection.UserStatus.Depression
-                Case ""
+                Case "Дома"
                     Return Global.IcqClient.OscConnection.UserStatus.AtHome
-                Case ""
+                Case "На работе"
                     Return Global.IcqClient.OscConnection.UserStatus.AtWork
-                Case ""
+                Case "Обедаю"
                     Return Global.IcqClient.OscConnection.UserStatus.Lunch
-                Case ""
+                Case "Отошел"
                     Return Global.IcqClient.OscConnection.UserStatus.Away
-                Case ""
+                Case "Недоступен"
                     Return Global.IcqClient.OscConnection.UserStatus.NotAvailable
-                Case ""
+                Case "Занят"
                     Return Global.IcqClient.OscConnection.UserStatus.Occupied
-                Case ""
+                Case "Не беспокоить"
                     Return Global.IcqClient.OscConnection.UserStatus.DoNotDisturb
             End Select
             Return status
         End Function
+#End Region
+
+#Region "window"
+        Private Sub LoadStyleSheet()
+            TrayIcon.Icon = Me.Icon
+            TrayIcon.Text = Me.Text
+        End Sub
+
+        Private Sub LoadUsersFilter()
+            list_users.Items.Clear()
+            Dim adoRS As New Global.Data.RecordsetAccess(Database)
+            adoRS.Open2("SELECT * FROM `ryx` ORDER BY `Nickname`", False)
+            While Not adoRS.EOF()
+                Dim nick As String = Trim(adoRS.GetField("Nickname"))
+                If InStr(nick, text_users_filter.Text, CompareMethod.Text) > 0 And Not Moderators.Contains(nick) Then list_users.Items.Add(nick)
+                adoRS.MoveNext()
+            End While
+            adoRS.Close()
+            ModersListBox.Items.Clear()
+            For Each moder As String In Moderators
+                If InStr(moder, text_moders_filter.Text, CompareMethod.Text) > 0 Then ModersListBox.Items.Add(moder)
+            Next
+        End Sub
+
+        Private Sub LoadDefaultSettings()
+            TextBox1.Text = "Вы заблокированы до"
+            TextBox9.Text = "Ваш ник изменен на"
+            TextBox10.Text = "Этот ник уже занят"
+            TextBox12.Text = "Ник слишком длинный: не больше 15 символов"
+            TextBox5.Text = "Вы зарегистрированы под ником"
+            TextBox6.Text = "Ник слишком короткий: не меньше 3 символов"
+            TextBox7.Text = "Этот ник зарезервирован чатом"
+            TextBox8.Text = "Вы уже зарегистрированы под ником"
+            TextBox3.Text = "Ник не может быть пустым"
+            TextBox4.Text = "Заблокировал"
+            TextBox2.Text = "Причина"
+            TextBox49.Text = "пользователей по рейтингу"
+            TextBox50.Text = "Лучшие "
+            TextBox39.Text = "Пользователей в чате:"
+            TextBox40.Text = "Комнат:"
+            TextBox41.Text = "покинул чат. Причина:"
+            TextBox42.Text = "Последние сообщения в комнатах:"
+            TextBox43.Text = "Пользователь"
+            TextBox44.Text = "Вы отключены от чата. Причина:"
+            NicknameRegistry.SetStoredValue("defaults", "1")
+        End Sub
+
+        Public Sub HideToTray()
+            TrayIcon.Visible = True
+            ' a window that is still loading is shown after Load: hide it once it is
+            BeginInvoke(New ActionHandler(AddressOf Hide))
+        End Sub
+
+        Private Sub RefreshCounters()
+            Dim votes_text As String = ""
+            Dim i_vote As Integer
+            For i_vote = 0 To list_votes.Items.Count - 1
+                votes_text = votes_text & list_votes.Items(i_vote) & ": " & Counters(i_vote) & vbCrLf
+            Next
+            text_votesres.Text = votes_text
+        End Sub
+
+        Public Sub WriteTrace(ByVal text As String)
+            text_chat.AppendText(Date.Now.ToString("HH:mm:ss") & " " & text & vbCrLf)
+        End Sub
+
+        Public Sub BroadcastMessage(ByVal text As String)
+            For Each req As ChatRequest In Requests
+                SendMessageChunked(text, req._uin)
+            Next
+        End Sub
+
+        Private Function GetLastRoomMessage(ByVal room As Integer) As String
+            Dim last As RoomMessage = list_rooms_chats(room)._messages(User_Counts)
+            If last._text = "" Then Return ""
+            Return NicknameRegistry.GetNickByUin(last._uin) & ": " & last._text
+        End Function
+
+        Private Sub HideOnTrayButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HideOnTrayButton.Click
+            HideToTray()
+        End Sub
+
+        Private Sub butt_tomoders_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butt_tomoders.Click
+            If list_users.SelectedItem Is Nothing Then Return
+            Moderators.Add(list_users.SelectedItem)
+            SetModerator(list_users.SelectedItem, True)
+            LoadUsersFilter()
+        End Sub
+
+        Private Sub butt_tousers_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butt_tousers.Click
+            If ModersListBox.SelectedItem Is Nothing Then Return
+            Moderators.Remove(ModersListBox.SelectedItem)
+            SetModerator(ModersListBox.SelectedItem, False)
+            LoadUsersFilter()
+        End Sub
+
+        Private Sub filter_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles text_users_filter.TextChanged, text_moders_filter.TextChanged
+            LoadUsersFilter()
+        End Sub
+
+        Private Function EditUserCommand(ByRef contact As ContactRecord) As Boolean
+            Dim dialog As New UserCommands.UserCommandDialog
+            dialog.text_usr_cmd.Text = contact._nick
+            dialog.combo_usr_cmd.Text = contact._uin
+            dialog.text_usr_cmd_path.Text = contact._comment
+            If dialog.ShowDialog(Me) <> DialogResult.OK Then Return False
+            contact._nick = dialog.text_usr_cmd.Text
+            contact._uin = dialog.combo_usr_cmd.Text
+            contact._comment = dialog.text_usr_cmd_path.Text
+            Return True
+        End Function
+
+        Private Sub butt_add_uesercmd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butt_add_uesercmd.Click
+            Dim contact As New ContactRecord
+            If Not EditUserCommand(contact) Then Return
+            Contacts.Add(contact)
+            list_user_commands.Items.Add(contact._nick)
+        End Sub
+
+        Private Sub butt_mod_uesercmd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butt_mod_uesercmd.Click
+            Dim i_cmd As Integer = list_user_commands.SelectedIndex
+            If i_cmd < 0 Then Return
+            Dim contact As ContactRecord = Contacts(i_cmd)
+            If Not EditUserCommand(contact) Then Return
+            Contacts(i_cmd) = contact
+            list_user_commands.Items(i_cmd) = contact._nick
+        End Sub
+
+        Private Sub butt_del_uesercmd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butt_del_uesercmd.Click
+            Dim i_cmd As Integer = list_user_commands.SelectedIndex
+            If i_cmd < 0 Then Return
+            Contacts.RemoveAt(i_cmd)
+            list_user_commands.Items.RemoveAt(i_cmd)
+        End Sub
 #End Region
 
 #Region "NEW functions"
@@ -533,7 +710,7 @@ Namespace ChatClient
             Dim adoRS As New Global.Data.RecordsetAccess(Database)
             adoRS.Open2("SELECT * FROM `c_list`  WHERE `cb_sender` = '" & Replace(nick, "'", "''") & "' ", True)
             If Not adoRS.EOF Then
-                adoRS.SetFieldValue("cb_moder", moder)
+                adoRS.SetField("cb_moder", moder)
             End If
             adoRS.Update()
             adoRS.Close()
@@ -618,7 +795,7 @@ Namespace ChatClient
         Public Sub SendMessageChunked(ByVal ans As String, ByVal _uin As String, Optional ByVal addrekl As Boolean = True)
             If ans = "" Or _uin = "" Then Return
             If addrekl And AddReklCheckBox.Checked Then
-                ans = ans & "" & NicknameRegistry.GetStoredValue("")
+                ans = ans & rekl_delim & NicknameRegistry.GetStoredValue("rekl")
             End If
             Dim temp As String
             Dim temp_part As Long
@@ -641,7 +818,7 @@ Namespace ChatClient
         End Sub
 
         Private Sub SiteLinkLabel_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles SiteLinkLabel.LinkClicked
-            SiteLinkLabel.Links(0).LinkData = ""
+            SiteLinkLabel.Links(0).LinkData = "http://updates.example/"
             System.Diagnostics.Process.Start(e.Link.LinkData.ToString())
         End Sub
 

@@ -80,5 +80,61 @@ elo:    : GoTo ele
 ele:    Exit Function
 elo:    : GoTo ele
     End Function
+
+    ''' <summary>Is the recordset past its last record (or not open)?</summary>
+    Public Function EOF() As Boolean
+        On Error GoTo elo
+        EOF = True
+        EOF = Records.EOF
+ele:    Exit Function
+elo:    : GoTo ele
+    End Function
+
+    ''' <summary>Value of a field of the current record</summary>
+    ''' <param name="Fieldname">Name of the field</param>
+    ''' <returns>The value, "" for NULL</returns>
+    Public Function GetField(ByVal Fieldname As String) As Object
+        On Error GoTo elo
+        GetField = ""
+        If Not IsDBNull(Records.Fields(Fieldname).Value) Then GetField = Records.Fields(Fieldname).Value
+ele:    Exit Function
+elo:    : GoTo ele
+    End Function
+
+    ''' <summary>Move to the next record</summary>
+    Public Function MoveNext() As Boolean
+        On Error GoTo elo
+        Records.MoveNext()
+        Return True
+ele:    Exit Function
+elo:    : GoTo ele
+    End Function
+
+    ''' <summary>Add a new record to the recordset</summary>
+    Public Function AddNew() As Boolean
+        On Error GoTo elo
+        Records.AddNew()
+        Return True
+ele:    Exit Function
+elo:    : GoTo ele
+    End Function
+
+    ''' <summary>Write the current record to the database</summary>
+    Public Function Update() As Boolean
+        On Error GoTo elo
+        Records.Update()
+        Return True
+ele:    Exit Function
+elo:    : GoTo ele
+    End Function
+
+    ''' <summary>Close the recordset</summary>
+    Public Function Close() As Boolean
+        On Error GoTo elo
+        Records.Close()
+        Return True
+ele:    Exit Function
+elo:    : GoTo ele
+    End Function
 End Class
 End Namespace

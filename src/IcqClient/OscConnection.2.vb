@@ -16,6 +16,17 @@ Partial Public Class OscConnection
 		''' </summary>
 		Public DataLength As UInt16
 		Public Snac As SnacPacket
+
+		''' <summary>
+		''' Initialize a FLAP from the 6-byte header and the SNAC that follows it at <paramref name="start"/>.
+		''' </summary>
+		Sub New(ByVal INdata() As Byte, ByVal start As Integer)
+			Me.StartMarker = INdata(start)
+			Me.Channel = INdata(start + 1)
+			Me.Sequence = ReadUInt16(INdata, start + 2)
+			Me.DataLength = ReadUInt16(INdata, start + 4)
+			Me.Snac = New SnacPacket(INdata, start + 6, Me.DataLength, Me.Channel)
+		End Sub
 	End Structure
 
 	''' <remarks>
@@ -148,6 +159,28 @@ Partial Public Class OscConnection
 			Me.Type = InType
 			Me.Length = block.Length
 			Me.Value = block
+		End Sub
+
+		''' <summary>
+		''' Get the TLV as bytes: type, length and value, big-endian
+		''' </summary>
+		Public Function GetDATA() As Byte()
+			Dim result As New List(Of Byte)
+			result.AddRange(ToBytes(Me.Type))
+			result.AddRange(ToBytes(Me.Length))
+			If Me.Value IsNot Nothing Then result.AddRange(Me.Value)
+			Return result.ToArray
+		End Function
+
+		''' <summary>
+		''' Append the <paramref name="block"/> to the value
+		''' </summary>
+		Public Sub AddBlock(ByVal block() As Byte)
+			Dim result As New List(Of Byte)
+			If Me.Value IsNot Nothing Then result.AddRange(Me.Value)
+			result.AddRange(block)
+			Me.Value = result.ToArray
+			Me.Length = Me.Value.Length
 		End Sub
 	End Structure
 #End Region

@@ -50,11 +50,11 @@ Partial Public Class OscConnection
 		Occupied = 16
 		DoNotDisturb = 2
 		FreeForChat = 32
-		WebAwareAway = 8193
-		ShowIpFlag = 24576
-		BirthdayFlag = 20480
-		WebAware = 16384
-		HideIpFlag = 12288
+		Lunch = 8193
+		AtWork = 24576
+		AtHome = 20480
+		Depression = 16384
+		Evil = 12288
 	End Enum
 
 	Private Function GetCapabilities(ByVal capa As CapabilityId) As Byte()
@@ -179,6 +179,49 @@ Partial Public Class OscConnection
 		Catch ex As Exception
 			RaiseEvent ErrorOccurred(ex.Message)
 			RaiseEvent LoginCompleted()
+		End Try
+	End Sub
+
+	''' <summary>
+	''' Close the connection
+	''' </summary>
+	Public Sub Dispose()
+		If cli IsNot Nothing Then cli.Close()
+	End Sub
+
+	''' <summary>
+	''' Sign off from ICQ
+	''' </summary>
+	Public Sub Disconnect()
+		Me.Dispose()
+		Me.StatusText = ""
+	End Sub
+
+	''' <summary>
+	''' Send a plain text message (channel 1, UTF-16) to <paramref name="toUin"/>
+	''' </summary>
+	Public Sub SendMessage(ByVal toUin As String, ByVal text As String)
+		Try
+			Dim msgData As New List(Of Byte)
+			Dim item As New Tlv
+			msgData.AddRange(BitConverter.GetBytes(DateTime.Now.Ticks))
+			msgData.AddRange(ToBytes(CUShort(1)))
+			msgData.Add(CByte(toUin.Length))
+			msgData.AddRange(Encoding.ASCII.GetBytes(toUin))
+			Dim inner As New List(Of Byte)
+			item.SetByteValue(&H501, 1)
+			inner.AddRange(item.GetDATA)
+			Dim textData As New List(Of Byte)
+			textData.AddRange(ToBytes(CUShort(2)))
+			textData.AddRange(ToBytes(CUShort(0)))
+			textData.AddRange(Encoding.BigEndianUnicode.GetBytes(text))
+			item.SetBytesValue(&H101, textData.ToArray)
+			inner.AddRange(item.GetDATA)
+			item.SetBytesValue(&H2, inner.ToArray)
+			msgData.AddRange(item.GetDATA)
+			Me.writeFlap(SendFLAP_SNAC(4, 6, 0, 6, msgData.ToArray))
+		Catch ex As Exception
+			RaiseEvent ErrorOccurred(ex.Message)
 		End Try
 	End Sub
 
@@ -347,8 +390,8 @@ Partial Public Class OscConnection
 
 										MessText = MessText.Replace(vbNullChar, "")
 										If Len(MessText) = 0 Then Exit Sub
-										MessageCleaner.KillHTML(MessText)
-										If LCase(Left(MessText, 6)) = "<html>" Then MessageCleaner.KillHTML2(MessText)
+										Global.c.MessageCleaner.KillHTML(MessText)
+										If LCase(Left(MessText, 6)) = "<html>" Then Global.c.MessageCleaner.KillHTML2(MessText)
 
 										RaiseEvent ContactMessageReceived(incMSG, MessText)
 									End If
@@ -387,8 +430,8 @@ Partial Public Class OscConnection
 													Dim MessText As String = enc2.GetString(SubTLV.Value, 53, LENG - 1)
 													MessText = MessText.Replace(vbNullChar, "")
 													If Len(MessText) = 0 Then Exit Sub
-													MessageCleaner.KillHTML(MessText)
-													If LCase(Left(MessText, 6)) = "<html>" Then MessageCleaner.KillHTML2(MessText)
+													Global.c.MessageCleaner.KillHTML(MessText)
+													If LCase(Left(MessText, 6)) = "<html>" Then Global.c.MessageCleaner.KillHTML2(MessText)
 
 													RaiseEvent ContactMessageReceived(incMSG, MessText)
 												End If
@@ -558,6 +601,46 @@ Partial Public Class OscConnection
 		Catch ex As Exception
 		End Try
 		Return tmp
+	End Function
+
+	Private Sub writeFlap(ByVal flap As FlapPacket)
+		Dim packet As New List(Of Byte)
+		packet.Add(flap.StartMarker)
+		packet.Add(flap.Channel)
+		packet.AddRange(ToBytes(flap.Sequence))
+		packet.AddRange(ToBytes(flap.DataLength))
+		If flap.Channel = 2 Then
+			packet.AddRange(ToBytes(flap.Snac.Family))
+			packet.AddRange(ToBytes(flap.Snac.Subtype))
+			packet.AddRange(ToBytes(flap.Snac.Flags))
+			packet.AddRange(ToBytes(flap.Snac.RequestId))
+		End If
+		If flap.Snac.Data IsNot Nothing Then packet.AddRange(flap.Snac.Data)
+		cli.Send(packet.ToArray)
+		seq = (seq + 1) Mod 65536
+	End Sub
+
+	Private Function SendFLAP_Pong() As FlapPacket
+		Dim tmp As New FlapPacket
+		tmp.StartMarker = &H2A
+		tmp.Channel = 5
+		tmp.Sequence = seq
+		tmp.DataLength = 0
+		Return tmp
+	End Function
+
+	Private Function SendFLAP_CLI_REQ_RATES() As FlapPacket
+		Return SendFLAP_SNAC(1, 6, 0, 6)
+	End Function
+
+	Private Function SendFLAP_CLI_REQ_BUDDYLIST() As FlapPacket
+		Return SendFLAP_SNAC(3, 2, 0, 2)
+	End Function
+
+	Private Function SendFLAP_SetupPrivacy() As FlapPacket
+		Dim item As New Tlv
+		item.SetUIntValue(6, CUInt(CurStatus))
+		Return SendFLAP_SNAC(1, 30, 0, 30, item.GetDATA)
 	End Function
 
 	Private Function CompareArrays(ByVal arr1() As Byte, ByVal arr2() As Byte) As Boolean

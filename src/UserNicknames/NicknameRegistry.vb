@@ -3,10 +3,10 @@ Partial Module NicknameRegistry
     Public Function LookupOrRegister(ByVal f_uin As String, ByVal Nickname As String, ByRef reged As Boolean) As String
         Dim rs As New ADODB.Recordset
         ' judge if the nickname is registered with the same f_uin
-        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", s.t.aez.afe.vt, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If Not rs.EOF Then
             ' yeah, the person is yet registered,so return a remind text
-            LookupOrRegister = s.t.aez.afe.ajo.Text + "·" & rs.Fields("Nickname").Value
+            LookupOrRegister = My.Forms.ChatClientForm.TextBox8.Text + "·" & rs.Fields("Nickname").Value
             rs.Close()
             Exit Function
         Else
@@ -16,12 +16,12 @@ Partial Module NicknameRegistry
             Nickname = Trim(Nickname)
             ' spaces can not be the first or last character
             If UCase(Nickname) = "" Then
-                LookupOrRegister = s.t.aez.afe.ajp.Text
+                LookupOrRegister = My.Forms.ChatClientForm.TextBox3.Text
                 Exit Function
             End If
             ' same with system name ,no...no...no
             If c.MessageCleaner.ady(Nickname) Then
-                LookupOrRegister = s.t.aez.afe.ajn.Text
+                LookupOrRegister = My.Forms.ChatClientForm.TextBox7.Text
                 Exit Function
             End If
             If Nickname = "" Or f_uin = "" Then
@@ -29,28 +29,28 @@ Partial Module NicknameRegistry
             End If
             ' the length of nickname must be in 3 to 15
             If Len(Nickname) < 3 Then
-                LookupOrRegister = s.t.aez.afe.ajm.Text
+                LookupOrRegister = My.Forms.ChatClientForm.TextBox6.Text
                 Exit Function
             End If
             If Len(Nickname) > 15 Then
-                LookupOrRegister = s.t.aez.afe.ajk.Text
+                LookupOrRegister = My.Forms.ChatClientForm.TextBox12.Text
                 Exit Function
             End If
-            rs.Open("select * from ryx where Nickname='" & Nickname & "'", s.t.aez.afe.vt, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+            rs.Open("select * from ryx where Nickname='" & Nickname & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             ' is there a same nickname?
             If rs.EOF Then
                 rs.Close()
-                rs.Open("ryx", s.t.aez.afe.vt, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                rs.Open("ryx", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 rs.AddNew()
                 rs.Fields("f_uin").Value = f_uin
                 rs.Fields("Nickname").Value = Nickname
-                rs.Fields("DateLogin").Value = azx()
+                rs.Fields("DateLogin").Value = Now
                 rs.Fields("rank").Value = 0
-                LookupOrRegister = s.t.aez.afe.ajl.Text & "·" & Nickname
+                LookupOrRegister = My.Forms.ChatClientForm.TextBox5.Text & "·" & Nickname
                 reged = True
                 rs.Update()
             Else
-                LookupOrRegister = s.t.aez.afe.ajj.Text
+                LookupOrRegister = My.Forms.ChatClientForm.TextBox10.Text
             End If
             rs.Close()
             rs = Nothing
@@ -76,46 +76,46 @@ Partial Module NicknameRegistry
         StripForbiddenChars(Nickname)
         Nickname = Trim(Nickname)
         If UCase(Nickname) = "" Then
-            RenameUser = s.t.aez.afe.ajp.Text
+            RenameUser = My.Forms.ChatClientForm.TextBox3.Text
             Exit Function
         End If
         If c.MessageCleaner.ady(Nickname) Then
-            RenameUser = s.t.aez.afe.ajn.Text
+            RenameUser = My.Forms.ChatClientForm.TextBox7.Text
             Exit Function
         End If
         If Nickname = "" Or f_uin = "" Then
             Exit Function
         End If
         If Len(Nickname) < 3 Then
-            RenameUser = s.t.aez.afe.ajm.Text
+            RenameUser = My.Forms.ChatClientForm.TextBox6.Text
             Exit Function
         End If
         If Len(Nickname) > 15 Then
-            RenameUser = s.t.aez.afe.ajk.Text
+            RenameUser = My.Forms.ChatClientForm.TextBox12.Text
             Exit Function
         End If
-        rs.Open("select * from ryx where Nickname='" & Nickname & "'", s.t.aez.afe.vt, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.Open("select * from ryx where Nickname='" & Nickname & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If rs.EOF Then
             rs.Close()
-            rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", s.t.aez.afe.vt, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+            rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             rs.Fields("Nickname").Value = Nickname
             ' add reset count
             On Error Resume Next
             Dim count As Integer = rs.Fields("Resetcount").Value
             rs.Fields("Resetcount").Value = count + 1
             rs.Update()
-            RenameUser = s.t.aez.afe.aji.Text & "·" & Nickname
+            RenameUser = My.Forms.ChatClientForm.TextBox9.Text & "·" & Nickname
             ren = True
             newname = Nickname
         Else
-            RenameUser = s.t.aez.afe.ajj.Text
+            RenameUser = My.Forms.ChatClientForm.TextBox10.Text
         End If
         rs.Close()
         rs = Nothing
     End Function
     Public Sub SetUserInfo(ByVal f_uin As String, ByVal info As String)
         Dim rs As New ADODB.Recordset
-        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", s.t.aez.afe.vt, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         StripForbiddenChars(info)
         info = Trim(info)
         If Len(info) > 500 Then
@@ -128,7 +128,7 @@ Partial Module NicknameRegistry
     End Sub
     Public Sub ClearUserValue(ByVal f_uin As String)
         Dim rs As New ADODB.Recordset
-        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", s.t.aez.afe.vt, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         rs.Fields("info").Value = ""
         rs.Update()
         rs.Close()
@@ -138,7 +138,7 @@ Partial Module NicknameRegistry
         ' get the rat from the db
         On Error Resume Next
         Dim rs As New ADODB.Recordset
-        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", s.t.aez.afe.vt, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         ReadUserLong = rs.Fields("rank").Value
         If ReadUserLong = -2 Then ReadUserLong = ""
         rs.Close()
@@ -147,7 +147,7 @@ Partial Module NicknameRegistry
     Public Sub SetUserRating(ByVal f_uin As String, ByVal rat As Long)
         On Error Resume Next
         Dim rs As New ADODB.Recordset
-        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", s.t.aez.afe.vt, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         rs.Fields("rank").Value = rat
         rs.Update()
         rs.Close()
@@ -158,8 +158,8 @@ Partial Module NicknameRegistry
         Dim Nickname As String
         StripForbiddenChars(f_descr)
         f_uin = Trim(f_uin)
-        Nickname = yf(f_uin)
-        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", s.t.aez.afe.vt, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        Nickname = GetNickByUin(f_uin)
+        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
         days = Int(days)
         If days < 0 Then days = 0
@@ -180,7 +180,7 @@ Partial Module NicknameRegistry
         'get the f_uin is locked?
         On Error Resume Next
         Dim rs As New ADODB.Recordset
-        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", s.t.aez.afe.vt, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         ReadUserFlag = rs.Fields("lockreged").Value
         rs.Close()
         rs = Nothing
@@ -189,7 +189,7 @@ Partial Module NicknameRegistry
         'You can change the rule for guessnum ,ie the number's range
         On Error Resume Next
         Dim rs As New ADODB.Recordset
-        rs.Open("select * from guess_num", s.t.aez.afe.vt, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.Open("select * from guess_num", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         CountRecords = rs.Fields("num").Value
         rs.Close()
         rs = Nothing
@@ -199,7 +199,7 @@ Partial Module NicknameRegistry
         Dim iNowTime As String
         iNowTime = Date.Now.Date.ToShortDateString
         iNowTime = iNowTime.Replace("/", "-")
-        rs.Open("select * from ryx where lockreged=true and (lockdate<'" & iNowTime & "' or lockdate='" & iNowTime & "') order by lockdate ", s.t.aez.afe.vt, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.Open("select * from ryx where lockreged=true and (lockdate<'" & iNowTime & "' or lockdate='" & iNowTime & "') order by lockdate ", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If rs.EOF = False Then
             rs.MoveFirst()
         End If
@@ -220,14 +220,14 @@ Partial Module NicknameRegistry
         Dim iDate As Date
         Dim iLockmoder As String
         Dim iLockdesc As String
-        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", s.t.aez.afe.vt, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         iDate = rs.Fields("lockdate").Value
         iLockmoder = ""
         iLockdesc = ""
-        If Not IsDBNull(rs.Fields("lockmoder")) Then iLockmoder = yf(rs.Fields("lockmoder").Value)
+        If Not IsDBNull(rs.Fields("lockmoder")) Then iLockmoder = GetNickByUin(rs.Fields("lockmoder").Value)
         If Not IsDBNull(rs.Fields("lockdesc")) Then iLockdesc = rs.Fields("lockdesc").Value
         iDate = iDate.Date
-        BuildUserSummary = s.t.aez.afe.ajh.Text + "·" & iDate & IIf(Not iLockmoder = "", "·" + s.t.aez.afe.amp.Text & "·" & iLockmoder, "") & IIf(Not iLockdesc = "", "·" & s.t.aez.afe.ams.Text + "·" & iLockdesc, "")
+        BuildUserSummary = My.Forms.ChatClientForm.TextBox1.Text + "·" & iDate & IIf(Not iLockmoder = "", "·" + My.Forms.ChatClientForm.TextBox4.Text & "·" & iLockmoder, "") & IIf(Not iLockdesc = "", "·" & My.Forms.ChatClientForm.TextBox2.Text + "·" & iLockdesc, "")
         rs.Close()
         rs = Nothing
     End Function
@@ -235,9 +235,9 @@ Partial Module NicknameRegistry
         On Error Resume Next
         Dim rs As New ADODB.Recordset
         Dim temp As Integer
-        rs.Open("select * from ryx order by rank desc", s.t.aez.afe.vt, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.Open("select * from ryx order by rank desc", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         rs.MoveFirst()
-        BuildListing = s.t.aez.afe.amv.Text & leng & "·" & s.t.aez.afe.amu.Text & vbCrLf
+        BuildListing = My.Forms.ChatClientForm.TextBox50.Text & leng & "·" & My.Forms.ChatClientForm.TextBox49.Text & vbCrLf
         For temp = 1 To leng
             If rs.Fields("rank").Value <> 0 Then BuildListing = BuildListing & temp & ": " & rs.Fields("Nickname").Value & ":" & rs.Fields("rank").Value & vbCrLf
             rs.MoveNext()
@@ -249,7 +249,7 @@ Partial Module NicknameRegistry
         IsDatabaseAvailable = True
         Dim rs As New ADODB.Recordset
         Try
-            rs.Open("select * from ryx", s.t.aez.afe.vt)
+            rs.Open("select * from ryx", My.Forms.ChatClientForm.Database)
             ' if the record is empty ,then no registered member
             If rs.EOF Then
                 IsDatabaseAvailable = False
@@ -260,10 +260,10 @@ Partial Module NicknameRegistry
         End Try
     End Function
     Public Function BuildConnectionString(ByVal databasePath As String, ByVal pass As String) As String
-        BuildConnectionString = "" & databasePath & ";Data Source=.;" & IIf(pass.Length = 0, "", "Jet OLEDB:Database Password=" & pass) & ";" & ""
+        BuildConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & databasePath & ";Data Source=.;" & IIf(pass.Length = 0, "", "Jet OLEDB:Database Password=" & pass) & ";" & ""
     End Function
     Public Sub SaveTextBox(ByRef text As TextBox)
-        yg(text.Name, text.Text)
+        SetStoredValue(text.Name, text.Text)
     End Sub
     Public Sub SaveControls(ByVal ct As Control)
         Dim ctl As Control
@@ -272,13 +272,13 @@ Partial Module NicknameRegistry
             Select Case ctl.GetType.ToString
                 Case "System.Windows.Forms.TextBox", "System.Windows.Forms.Label"
                     If ctl.Name = "win_num" Then
-                        yg(ctl.Name.ToString, c.MessageCleaner.aed(ctl.Text))
+                        SetStoredValue(ctl.Name.ToString, c.MessageCleaner.EncryptText(ctl.Text))
                     Else
-                        yg(ctl.Name.ToString, ctl.Text)
+                        SetStoredValue(ctl.Name.ToString, ctl.Text)
                     End If
                 Case "System.Windows.Forms.CheckBox"
                     cx = ctl
-                    yg(cx.Name.ToString, cx.Checked)
+                    SetStoredValue(cx.Name.ToString, cx.Checked)
             End Select
         Next
     End Sub
@@ -291,7 +291,7 @@ Partial Module NicknameRegistry
                 Select Case ctl.GetType.ToString
                     Case "System.Windows.Forms.TextBox", "System.Windows.Forms.Label"
                         If ctl.Name = "win_num" Then
-                            ctl.Text = c.MessageCleaner.aee(v)
+                            ctl.Text = c.MessageCleaner.DecryptText(v)
                         Else
                             ctl.Text = v
                         End If
@@ -301,6 +301,79 @@ Partial Module NicknameRegistry
                 End Select
             End If
         Next
+    End Sub
+    Private Function OpenWithParameter(ByVal sql As String, ByVal value As String) As ADODB.Recordset
+        ' the recordset of a query with one ? parameter, editable
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = My.Forms.ChatClientForm.Database
+        cmd.CommandText = sql
+        cmd.Parameters.Append(cmd.CreateParameter("value", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, value))
+        OpenWithParameter = New ADODB.Recordset
+        OpenWithParameter.Open(cmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+    End Function
+    Public Function GetStoredValue(ByVal key As String) As String
+        On Error Resume Next
+        GetStoredValue = ""
+        Dim rs As ADODB.Recordset = OpenWithParameter("select * from c_list where cb_sender=?", key)
+        If Not rs.EOF Then GetStoredValue = rs.Fields("cb_value").Value & ""
+        rs.Close()
+    End Function
+    Public Sub SetStoredValue(ByVal key As String, ByVal value As String)
+        Dim rs As ADODB.Recordset = OpenWithParameter("select * from c_list where cb_sender=?", key)
+        If rs.EOF Then
+            rs.AddNew()
+            rs.Fields("cb_sender").Value = key
+        End If
+        rs.Fields("cb_value").Value = value
+        rs.Update()
+        rs.Close()
+    End Sub
+    Public Function GetNickByUin(ByVal f_uin As String) As String
+        On Error Resume Next
+        GetNickByUin = ""
+        Dim rs As ADODB.Recordset = OpenWithParameter("select * from ryx where f_uin=?", f_uin)
+        If Not rs.EOF Then GetNickByUin = rs.Fields("Nickname").Value & ""
+        rs.Close()
+    End Function
+    Public Sub CreateDatabase()
+        ' the base tables and the chat's own record; harmless on an existing database
+        On Error Resume Next
+        Dim db As ADODB.Connection = My.Forms.ChatClientForm.Database
+        db.Execute("create table ryx (f_uin text(20), Nickname text(50), DateLogin datetime, rank long, Resetcount long, info longtext, lockreged bit, lockmoder text(20), lockdesc text(255), lockdate datetime, lockcount long)")
+        db.Execute("create table c_list (cb_sender text(255), cb_value longtext, cb_moder bit)")
+        db.Execute("create table c_cmds (nick text(255), uin text(255), comment text(255))")
+        db.Execute("create table c_rooms (room text(255))")
+        db.Execute("create table c_moders (moder text(255))")
+        Dim rs As New ADODB.Recordset
+        rs.Open("ryx", db, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.AddNew()
+        rs.Fields("f_uin").Value = My.Forms.ChatClientForm.text_UIN.Text
+        rs.Fields("Nickname").Value = c.MessageCleaner.SystemNames(0)
+        rs.Fields("DateLogin").Value = Now
+        rs.Fields("rank").Value = -2
+        rs.Update()
+        rs.Close()
+    End Sub
+    Public Sub UpgradeToVersion3()
+        On Error Resume Next
+        My.Forms.ChatClientForm.Database.Execute("create table deals (id long, uin text(20), ware text(50), [count] long)")
+        SetStoredValue("db_version", "3")
+    End Sub
+    Public Sub UpgradeToVersion4()
+        ' the range of the guess game
+        On Error Resume Next
+        Dim rs As New ADODB.Recordset
+        My.Forms.ChatClientForm.Database.Execute("create table guess_num (num long)")
+        rs.Open("guess_num", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        rs.AddNew("num", 100)
+        rs.Update()
+        rs.Close()
+        SetStoredValue("db_version", "4")
+    End Sub
+    Public Sub UpgradeToVersion5()
+        On Error Resume Next
+        My.Forms.ChatClientForm.Database.Execute("create table c_votes (vote_id long, vote_name text(255), vote_count long)")
+        SetStoredValue("db_version", "5")
     End Sub
 End Module
 End Namespace
