@@ -41,7 +41,7 @@ Public Module MessageCleaner
     End Function
 
     Public Function ReadFileText(ByVal path As String) As String
-        Return Trim(IO.File.ReadAllText(path))
+        Return IO.File.ReadAllText(path).Trim()
     End Function
 
     ''' <summary>Downloads the text at <paramref name="url"/></summary>
