@@ -48,6 +48,7 @@ Public Module Chat
         ChatClient.ChatClientForm.StartupFolder = dir & "\"
         Shown.Clear()
         form.Show()
+        Threading.SynchronizationContext.SetSynchronizationContext(New ThreadContext)
         Return form
     End Function
 
@@ -72,4 +73,22 @@ Public Module Chat
             End If
         Next
     End Sub
+
+    ''' <summary>
+    ''' Mono's WindowsFormsSynchronizationContext posts to the first thread that made one;
+    ''' the window of each test thread gets its socket events through this one instead.
+    ''' </summary>
+    Private Class ThreadContext
+        Inherits Threading.SynchronizationContext
+        Private ReadOnly target As New Control
+
+        Public Sub New()
+            target.CreateControl()
+            Dim handle As IntPtr = target.Handle
+        End Sub
+
+        Public Overrides Sub Post(ByVal d As Threading.SendOrPostCallback, ByVal state As Object)
+            target.BeginInvoke(d, state)
+        End Sub
+    End Class
 End Module
