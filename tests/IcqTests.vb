@@ -1,23 +1,36 @@
 Public Class IcqTests
+    Implements IDisposable
     Private Const ChatUin As String = "100001"
-    Private Received As New List(Of String)
+    Private ReadOnly Received As New List(Of String)
+    Private ReadOnly server As New IcqServer.OscarServer(0, ChatUin & ":pw" & ChatUin, "200002:pw200002", "300003:pw300003")
 
-    Private Function NewServer() As IcqServer.OscarServer
-        Dim server As New IcqServer.OscarServer(0, ChatUin & ":chatpw", "200002:peerpw", "300003:thirdpw")
+    Public Sub New()
         server.Start()
         Environment.SetEnvironmentVariable("ICQ_SERVER", "127.0.0.1")
-        Return server
-    End Function
+    End Sub
 
-    Private Sub GoOnline(ByVal form As ChatClient.ChatClientForm, ByVal server As IcqServer.OscarServer, ByVal uin As String, ByVal password As String)
+    Public Sub Dispose() Implements IDisposable.Dispose
+        server.Stop()
+    End Sub
+
+    Private Sub GoOnline(ByVal form As ChatClient.ChatClientForm, ByVal uin As String, ByVal password As String)
         form.IcqClient.Port = server.Port
         form.text_UIN.Text = uin
         form.PasswordTextBox.Text = password
         form.butt_online.PerformClick()
     End Sub
 
-    Private Function Peer(ByVal server As IcqServer.OscarServer, ByVal uin As String, ByVal password As String) As IcqClient.OscConnection
-        Dim client As New IcqClient.OscConnection With {.Server = "127.0.0.1", .Port = server.Port, .Uin = uin, .Password = password}
+    ''' <summary>The window online as the chat's UIN, and each other client online and heard by it</summary>
+    Private Function OnlineWindow(ByVal ParamArray peerUins() As String) As ChatClient.ChatClientForm
+        OnlineWindow = Chat.Start(Chat.NewFolder())
+        GoOnline(OnlineWindow, ChatUin, "pw" & ChatUin)
+        For Each uin As String In peerUins
+            Ping(OnlineWindow, Peer(uin))
+        Next
+    End Function
+
+    Private Function Peer(ByVal uin As String) As IcqClient.OscConnection
+        Dim client As New IcqClient.OscConnection With {.Server = "127.0.0.1", .Port = server.Port, .Uin = uin, .Password = "pw" & uin}
         AddHandler client.ContactMessageReceived, Sub(from, text) Received.Add(client.Uin & "<" & from & ": " & text)
         client.SignOn(IcqClient.OscConnection.UserStatus.Online)
         Return client
@@ -35,12 +48,10 @@ Public Class IcqTests
     <Fact> Sub WindowSignsOnAndOff()
         Chat.Run(
             Sub()
-                Dim server = NewServer()
-                Dim form = Chat.Start(Chat.NewFolder())
-                GoOnline(form, server, ChatUin, "chatpw")
+                Dim form = OnlineWindow()
                 Assert.False(form.butt_online.Enabled)
                 Assert.True(form.butt_offline.Enabled)
-                Dim other = Peer(server, "200002", "peerpw")
+                Dim other = Peer("200002")
                 Ping(form, other)
                 Dim left As String = ""
                 AddHandler other.StatusChanged, Sub(uin, status) left = uin
@@ -49,39 +60,33 @@ Public Class IcqTests
                 Assert.False(form.butt_offline.Enabled)
                 Assert.True(Chat.WaitFor(Function() left = ChatUin))
                 form.Close()
-                server.Stop()
             End Sub)
     End Sub
 
     <Fact> Sub RefusedLoginIsTraced()
         Chat.Run(
             Sub()
-                Dim server = NewServer()
                 Dim form = Chat.Start(Chat.NewFolder())
-                GoOnline(form, server, ChatUin, "wrong")
+                GoOnline(form, ChatUin, "wrong")
                 Assert.True(Chat.WaitFor(Function() form.text_chat.Text.Contains("Incorrect password")))
                 form.butt_offline.PerformClick()
-                GoOnline(form, server, "999999", "chatpw")
+                GoOnline(form, "999999", "pw" & ChatUin)
                 Assert.True(Chat.WaitFor(Function() form.text_chat.Text.Contains("Invalid account")))
                 form.Close()
-                server.Stop()
             End Sub)
     End Sub
 
     <Fact> Sub MessagesArriveCleanedOnBothChannels()
         Chat.Run(
             Sub()
-                Dim server = NewServer()
-                Dim form = Chat.Start(Chat.NewFolder())
-                GoOnline(form, server, ChatUin, "chatpw")
-                Dim other = Peer(server, "200002", "peerpw")
+                Dim form = OnlineWindow()
+                Dim other = Peer("200002")
                 Ping(form, other)
                 other.SendMessage(ChatUin, "<html><b>Привет</b>, мир &amp; всем<br>до встречи</html>")
                 Assert.True(Chat.WaitFor(Function() form.text_chat.Text.Contains("200002: Привет, мир & всем" & vbCrLf & "до встречи")))
                 SendOnChannel2(other, ChatUin, "Второй канал")
                 Assert.True(Chat.WaitFor(Function() form.text_chat.Text.Contains("200002: Второй канал")))
                 form.Close()
-                server.Stop()
             End Sub)
     End Sub
 
@@ -111,28 +116,18 @@ Public Class IcqTests
     <Fact> Sub SigningOnElsewhereDisconnectsTheWindow()
         Chat.Run(
             Sub()
-                Dim server = NewServer()
-                Dim form = Chat.Start(Chat.NewFolder())
-                GoOnline(form, server, ChatUin, "chatpw")
-                Ping(form, Peer(server, "200002", "peerpw"))
-                Peer(server, ChatUin, "chatpw")
+                Dim form = OnlineWindow("200002")
+                Peer(ChatUin)
                 Assert.True(Chat.WaitFor(Function() form.butt_online.Enabled))
                 Assert.Contains("Отключение от сервера", form.text_chat.Text)
                 form.Close()
-                server.Stop()
             End Sub)
     End Sub
 
     <Fact> Sub QueuedMessagesReachTheUsers()
         Chat.Run(
             Sub()
-                Dim server = NewServer()
-                Dim form = Chat.Start(Chat.NewFolder())
-                GoOnline(form, server, ChatUin, "chatpw")
-                Dim other = Peer(server, "200002", "peerpw")
-                Dim third = Peer(server, "300003", "thirdpw")
-                Ping(form, other)
-                Ping(form, third)
+                Dim form = OnlineWindow("200002", "300003")
                 form.AddReklCheckBox.Checked = True
                 Dim text As String = New String("а"c, 1250) & New String("б"c, 1250) & "в"
                 form.SendMessageChunked(text, "200002")
@@ -158,7 +153,6 @@ Public Class IcqTests
                 Assert.Contains("300003<100001: " & form.TextBox43.Text & "  200002 " & form.TextBox41.Text & " флуд", Received)
                 Assert.Equal("300003", form.Requests.Single()._uin)
                 form.Close()
-                server.Stop()
             End Sub)
     End Sub
 End Class

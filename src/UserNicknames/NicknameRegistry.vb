@@ -311,12 +311,16 @@ Partial Module NicknameRegistry
         OpenWithParameter = New ADODB.Recordset
         OpenWithParameter.Open(cmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
     End Function
-    Public Function GetStoredValue(ByVal key As String) As String
+    Private Function ReadWithParameter(ByVal sql As String, ByVal value As String, ByVal field As String) As String
+        ' the field of the first record, "" when none
         On Error Resume Next
-        GetStoredValue = ""
-        Dim rs As ADODB.Recordset = OpenWithParameter("select * from c_list where cb_sender=?", key)
-        If Not rs.EOF Then GetStoredValue = rs.Fields("cb_value").Value & ""
+        ReadWithParameter = ""
+        Dim rs As ADODB.Recordset = OpenWithParameter(sql, value)
+        If Not rs.EOF Then ReadWithParameter = rs.Fields(field).Value & ""
         rs.Close()
+    End Function
+    Public Function GetStoredValue(ByVal key As String) As String
+        GetStoredValue = ReadWithParameter("select * from c_list where cb_sender=?", key, "cb_value")
     End Function
     Public Sub SetStoredValue(ByVal key As String, ByVal value As String)
         Dim rs As ADODB.Recordset = OpenWithParameter("select * from c_list where cb_sender=?", key)
@@ -329,11 +333,7 @@ Partial Module NicknameRegistry
         rs.Close()
     End Sub
     Public Function GetNickByUin(ByVal f_uin As String) As String
-        On Error Resume Next
-        GetNickByUin = ""
-        Dim rs As ADODB.Recordset = OpenWithParameter("select * from ryx where f_uin=?", f_uin)
-        If Not rs.EOF Then GetNickByUin = rs.Fields("Nickname").Value & ""
-        rs.Close()
+        GetNickByUin = ReadWithParameter("select * from ryx where f_uin=?", f_uin, "Nickname")
     End Function
     Public Sub CreateDatabase()
         ' the base tables and the chat's own record; harmless on an existing database
