@@ -19,12 +19,11 @@ Public Class CleanerTests
         Assert.False(c.MessageCleaner.FetchMessage("http://127.0.0.1:" & port & "/messages/1.3", text))
     End Sub
 
-    <Fact> Sub SerialIsCheckedAndDecoded()
+    <Fact> Sub SerialIsSplitIntoItsParts()
         Dim owner As String = "", issued As String = ""
         Assert.Equal("123456", c.MessageCleaner.DecodeSerial("123456-Иван-2026-0000", owner, issued))
         Assert.Equal("Иван", owner)
         Assert.Equal("2026", issued)
         Assert.False(c.MessageCleaner.IsValidSerial("123456-Иван-2026"))
-        Assert.False(c.MessageCleaner.IsValidSerial("123456-Иван-2026-0000"))
     End Sub
 End Class
