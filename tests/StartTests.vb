@@ -115,6 +115,7 @@ Public Class StartTests
                 form = Chat.Start(dir)
                 Assert.StartsWith("Программа работает в демо-режиме", form.label_license.Text)
                 Assert.Equal(2, Chat.Shown.Count)
+                Assert.False(IO.File.Exists(dir & "/costs.txt"))
                 form.Close()
             End Sub)
     End Sub

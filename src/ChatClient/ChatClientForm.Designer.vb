@@ -187,7 +187,7 @@ Namespace ChatClient
             Me.MainTabControl.Controls.Add(Me.TabPage8)
             Me.MainTabControl.Location = New System.Drawing.Point(0, 0)
             Me.MainTabControl.Name = "MainTabControl"
-            Me.MainTabControl.Size = New System.Drawing.Size(1000, 720)
+            Me.MainTabControl.Size = New System.Drawing.Size(1000, 780)
             '
             'FirstTabPage
             '
@@ -202,7 +202,7 @@ Namespace ChatClient
             Me.FirstTabPage.Controls.Add(Me.butt_online)
             Me.FirstTabPage.Location = New System.Drawing.Point(4, 22)
             Me.FirstTabPage.Name = "FirstTabPage"
-            Me.FirstTabPage.Size = New System.Drawing.Size(992, 694)
+            Me.FirstTabPage.Size = New System.Drawing.Size(992, 754)
             Me.FirstTabPage.Text = "Подключение"
             '
             'StatusComboBox
@@ -287,7 +287,7 @@ Namespace ChatClient
             Me.TabPage2.Controls.Add(Me.interface_box)
             Me.TabPage2.Location = New System.Drawing.Point(4, 22)
             Me.TabPage2.Name = "TabPage2"
-            Me.TabPage2.Size = New System.Drawing.Size(992, 694)
+            Me.TabPage2.Size = New System.Drawing.Size(992, 754)
             Me.TabPage2.Text = "Настройки"
             '
             'text_BasePath
@@ -547,7 +547,7 @@ Namespace ChatClient
             Me.TabPage8.Controls.Add(Me.CommandPanel)
             Me.TabPage8.Location = New System.Drawing.Point(4, 22)
             Me.TabPage8.Name = "TabPage8"
-            Me.TabPage8.Size = New System.Drawing.Size(992, 694)
+            Me.TabPage8.Size = New System.Drawing.Size(992, 754)
             Me.TabPage8.Text = "Тексты"
             '
             'TextBox1
@@ -1044,7 +1044,7 @@ Namespace ChatClient
             Me.CommandPanel.Controls.Add(Me.dialog_golo)
             Me.CommandPanel.Location = New System.Drawing.Point(166, 502)
             Me.CommandPanel.Name = "CommandPanel"
-            Me.CommandPanel.Size = New System.Drawing.Size(818, 188)
+            Me.CommandPanel.Size = New System.Drawing.Size(818, 248)
             '
             'cmd_stat
             '
@@ -1173,7 +1173,7 @@ Namespace ChatClient
             Me.dialog_golo.Controls.Add(Me.newssend)
             Me.dialog_golo.Location = New System.Drawing.Point(3, 55)
             Me.dialog_golo.Name = "dialog_golo"
-            Me.dialog_golo.Size = New System.Drawing.Size(812, 130)
+            Me.dialog_golo.Size = New System.Drawing.Size(812, 190)
             Me.dialog_golo.Text = "Голосование"
             '
             'text_votesres
@@ -1195,7 +1195,7 @@ Namespace ChatClient
             Me.newssend.Controls.Add(Me.Group_vic)
             Me.newssend.Location = New System.Drawing.Point(418, 19)
             Me.newssend.Name = "newssend"
-            Me.newssend.Size = New System.Drawing.Size(388, 105)
+            Me.newssend.Size = New System.Drawing.Size(388, 165)
             Me.newssend.Text = "Рассылка"
             '
             'Group_vic
@@ -1205,14 +1205,14 @@ Namespace ChatClient
             Me.Group_vic.Controls.Add(Me.group_alerts)
             Me.Group_vic.Location = New System.Drawing.Point(6, 19)
             Me.Group_vic.Name = "Group_vic"
-            Me.Group_vic.Size = New System.Drawing.Size(376, 80)
+            Me.Group_vic.Size = New System.Drawing.Size(376, 140)
             Me.Group_vic.Text = "Викторина"
             '
             'label_license
             '
-            Me.label_license.Location = New System.Drawing.Point(6, 19)
+            Me.label_license.Location = New System.Drawing.Point(6, 80)
             Me.label_license.Name = "label_license"
-            Me.label_license.Size = New System.Drawing.Size(200, 39)
+            Me.label_license.Size = New System.Drawing.Size(364, 54)
             '
             'check_vkill
             '
@@ -1244,7 +1244,7 @@ Namespace ChatClient
             '
             Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
             Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-            Me.ClientSize = New System.Drawing.Size(1000, 720)
+            Me.ClientSize = New System.Drawing.Size(1000, 780)
             Me.Controls.Add(Me.MainTabControl)
             Me.Name = "ChatClientForm"
             Me.Text = "ICQ чат"

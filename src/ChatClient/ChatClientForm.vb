@@ -411,6 +411,7 @@ Namespace ChatClient
                     RegisteredUin = c.MessageCleaner.DecodeSerial(orig_serial, templs, templs)
                     label_license.Text = msg_register_serial & RegisteredUin
                 Else
+                    IO.File.Delete(StartupFolder & "costs.txt")
                     MsgBox("Программа удалила недействительный файл с регистрационным ключём")
                     label_license.Text = BezimitkaTextVKach
                 End If
