@@ -54,7 +54,7 @@ Public Class IcqTests
                 Dim other = Peer("200002")
                 Ping(form, other)
                 Dim left As String = ""
-                AddHandler other.StatusChanged, Sub(uin, status) left = uin
+                AddHandler other.StatusChanged, Sub(uin, status) If status = IcqClient.OscConnection.UserStatus.Offline Then left = uin
                 form.butt_offline.PerformClick()
                 Assert.True(form.butt_online.Enabled)
                 Assert.False(form.butt_offline.Enabled)

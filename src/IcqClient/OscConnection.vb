@@ -18,7 +18,7 @@ Partial Public Class OscConnection
 
 	Private seq As Long
 	Private KEY As String
-	Private Cookie(255) As Byte
+	Private Cookie() As Byte
 	Private CurStatus As UserStatus
 	Private BOS_CAPABILITIES As Tlv
 	Private SockData As New List(Of Byte)
@@ -173,6 +173,7 @@ Partial Public Class OscConnection
 	Public Sub SignOn(ByVal status As UserStatus)
 		Try
 			Me.StatusText = ""
+			Me.Cookie = Nothing
 			Me.CurStatus = status
 			cli = New SocketConnection
 			cli.Connect(Server, Port)
@@ -263,8 +264,13 @@ Partial Public Class OscConnection
 			If flap.Channel = 1 AndAlso (flap.Snac.Family = 0 And flap.Snac.Subtype = 1) Then
 				If Me.StatusText <> STATUS_ONLINE Then
 					Me.StatusText = STATUS_ONLINE
-					Me.writeFlap(SendFLAP_Hello())
-					Me.writeFlap(SendFLAP_OpenConnection(Uin))
+					If Me.Cookie Is Nothing Then
+						Me.writeFlap(SendFLAP_Hello())
+						Me.writeFlap(SendFLAP_OpenConnection(Uin))
+					Else
+						'the main server after the redirect: sign on with the cookie
+						Me.writeFlap(SendFLAP_Cookie())
+					End If
 				Else
 					'keep alive
 					Me.writeFlap(SendFLAP_Pong())
@@ -449,7 +455,7 @@ Partial Public Class OscConnection
 
 				If flap.Snac.Family = 3 And flap.Snac.Subtype = 12 Then
 					Dim UsrUIN As String = Encoding.ASCII.GetString(flap.Snac.Data, 1, flap.Snac.Data(0))
-					RaiseEvent StatusChanged(UsrUIN, UserStatus.NoChange)
+					RaiseEvent StatusChanged(UsrUIN, UserStatus.Offline)
 				End If
 			End If
 
@@ -476,6 +482,22 @@ Partial Public Class OscConnection
 		tmp.Snac.Flags = &H8003
 		tmp.Snac.RequestId = &H40010
 		tmp.Snac.Data = New Byte() {&H0, &H0, &H0, &H1, &H80, &H3, &H0, &H4, &H0, &H10, &H0, &H0}
+		Return tmp
+	End Function
+
+	Private Function SendFLAP_Cookie() As FlapPacket
+		Dim tmp As New FlapPacket
+		tmp.StartMarker = &H2A
+		tmp.Channel = 1
+		tmp.Sequence = seq
+
+		Dim tlvData As New List(Of Byte)(New Byte() {&H0, &H0, &H0, &H1})
+		Dim item As New Tlv
+		item.SetBytesValue(&H6, Me.Cookie)
+		tlvData.AddRange(item.GetDATA)
+
+		tmp.Snac.Data = tlvData.ToArray
+		tmp.DataLength = tmp.Snac.Data.Length
 		Return tmp
 	End Function
 

@@ -1,14 +1,14 @@
 ' A stand-in for the ICQ login and BOS servers: a small OSCAR server on 127.0.0.1 that does
-' what this program's client (src/IcqClient/OscConnection) needs: the MD5 login, the BOS sign-on,
-' relaying messages, telling others when a session ends, and telling a session that a newer
-' sign-on of its UIN replaced it. The login listens on Port, the BOS on BosPort.
+' what this program's client (src/IcqClient/OscConnection) needs: the MD5 login, the BOS sign-on
+' with the login's cookie, relaying messages, telling others when a session ends, and telling a
+' session that a newer sign-on of its UIN replaced it. The login listens on Port, the BOS on BosPort.
 Namespace IcqServer
 Public Class OscarServer
 	Private ReadOnly wanted As Integer
 	Private ReadOnly passwords As New Dictionary(Of String, String)
 	Private ReadOnly gate As New Object ' guards everything below
 	Private ReadOnly online As New Dictionary(Of String, Session) ' UIN -> its current BOS session
-	Private ReadOnly passed As New List(Of String) ' UINs that passed the login and have not reached the BOS yet
+	Private ReadOnly passed As New Dictionary(Of String, String) ' cookie (Base64) -> UIN that passed the login and has not reached the BOS yet
 	Private ReadOnly conns As New List(Of Session)
 	Private ReadOnly rnd As New Random
 	Private login, bos As TcpListener
@@ -102,6 +102,7 @@ Public Class OscarServer
 			Do While ReadAll(s.Sock, head)
 				Dim body(head(4) * 256 + head(5) - 1) As Byte
 				If Not ReadAll(s.Sock, body) Then Exit Do
+				If head(1) = 1 AndAlso s.IsBos AndAlso Not SignOn(s, Tlvs(body, 4)) Then Exit Do
 				If head(1) = 2 AndAlso body.Length >= 10 AndAlso
 					Not Handle(s, body(0) * 256 + body(1), body(2) * 256 + body(3), Part(body, 10)) Then Exit Do
 			Loop
@@ -113,21 +114,12 @@ Public Class OscarServer
 	''' <returns>False to close the connection</returns>
 	Private Function Handle(ByVal s As Session, ByVal family As Integer, ByVal subtype As Integer, ByVal d() As Byte) As Boolean
 		Select Case family << 8 Or subtype
-			Case &H1706 ' UIN: a login asks for a key; a BOS connection is taken if the UIN has just passed the login
-				Dim uin = Encoding.ASCII.GetString(Tlvs(d)(1))
-				If Not s.IsBos Then
-					SyncLock gate
-						s.Key = rnd.Next(100000000, Integer.MaxValue).ToString
-					End SyncLock
-					s.Snac(23, 7, Cat(U16(s.Key.Length), Encoding.ASCII.GetBytes(s.Key)))
-					Return True
-				End If
-				If s.Uin IsNot Nothing Then Return True
+			Case &H1706 ' UIN: a login asks for a key
+				If s.IsBos Then Return True
 				SyncLock gate
-					If Not passed.Remove(uin) Then Return False
+					s.Key = rnd.Next(100000000, Integer.MaxValue).ToString
 				End SyncLock
-				s.Uin = uin
-				s.Snac(1, 3, Cat(U16(1), U16(2), U16(3), U16(4)))
+				s.Snac(23, 7, Cat(U16(s.Key.Length), Encoding.ASCII.GetBytes(s.Key)))
 			Case &H1702 ' MD5 login
 				If s.IsBos OrElse s.Key Is Nothing Then Return True
 				Dim t = Tlvs(d), uin = Encoding.ASCII.GetString(t(1)), pw As String = Nothing, err = 0
@@ -146,7 +138,7 @@ Public Class OscarServer
 					Dim cookie(15) As Byte
 					SyncLock gate
 						rnd.NextBytes(cookie)
-						passed.Add(uin)
+						passed(Convert.ToBase64String(cookie)) = uin
 					End SyncLock
 					reply = Cat(reply, Tlv(5, Encoding.ASCII.GetBytes("127.0.0.1:" & BosPort)), Tlv(6, cookie))
 				End If
@@ -178,6 +170,20 @@ Public Class OscarServer
 				If target IsNot Nothing Then target.Snac(4, 7, Cat(Part(d, 0, 10), New Byte() {CByte(s.Uin.Length)},
 					Encoding.ASCII.GetBytes(s.Uin), U16(0), U16(1), Tlv(1, New Byte() {0, &H50}), Part(d, 11 + d(10))))
 		End Select
+		Return True
+	End Function
+
+	''' <summary>The client's hello on the BOS: taken if it carries a cookie that the login has just handed out</summary>
+	''' <returns>False to close the connection</returns>
+	Private Function SignOn(ByVal s As Session, ByVal t As Dictionary(Of Integer, Byte())) As Boolean
+		If s.Uin IsNot Nothing Then Return True
+		Dim uin As String = Nothing
+		SyncLock gate
+			If Not t.ContainsKey(6) OrElse Not passed.TryGetValue(Convert.ToBase64String(t(6)), uin) Then Return False
+			passed.Remove(Convert.ToBase64String(t(6)))
+		End SyncLock
+		s.Uin = uin
+		s.Snac(1, 3, Cat(U16(1), U16(2), U16(3), U16(4)))
 		Return True
 	End Function
 
