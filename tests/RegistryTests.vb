@@ -45,6 +45,9 @@ Public Class RegistryTests
                 Assert.Equal("Василий", newname)
                 Assert.Equal("Василий", NicknameRegistry.GetNickByUin("1"))
                 Assert.Equal(1L, Field("select * from ryx where f_uin='1'", "Resetcount"))
+                Assert.Null(NicknameRegistry.RenameUser("3", "Гоша", ren, newname))
+                Assert.False(ren)
+                Assert.Equal("", Field("select * from ryx where Nickname='Гоша'", "f_uin"))
                 form.Close()
             End Sub)
     End Sub
@@ -81,6 +84,12 @@ Public Class RegistryTests
                 Assert.False(NicknameRegistry.ReadUserFlag("1"))
                 NicknameRegistry.BanUser("2", "флуд", "1", 0)
                 Assert.False(NicknameRegistry.ReadUserFlag("2"))
+
+                ' a user id without a record changes nothing
+                NicknameRegistry.SetUserInfo("3", "инфо")
+                NicknameRegistry.ClearUserValue("3")
+                NicknameRegistry.BanUser("3", "спам", "1", 3)
+                Assert.Equal(0L, Field("select count(*) from ryx where f_uin='3'", "Expr1000"))
                 form.Close()
             End Sub)
     End Sub

@@ -877,7 +877,7 @@ Namespace ChatClient
                 Dim _uin_balance As Long = NicknameRegistry.ReadUserLong(_uin)
                 NicknameRegistry.SetUserRating(_uin, _uin_balance - weapon_price)
             Catch ex As Exception
-
+                WriteTrace(ex.Message)
             End Try
         End Sub
 #End Region
@@ -896,7 +896,7 @@ Namespace ChatClient
                 adoRS_member.Close()
 
             Catch ex As Exception
-
+                WriteTrace(ex.Message)
             End Try
 
         End Function

@@ -31,6 +31,7 @@ Public Class RecordsetAccess
             rs.Update()
             InsertIfMissing = True
         End If
+        rs.Close()
 
 ele:    Exit Function
 elo:    : GoTo ele

@@ -98,6 +98,11 @@ Partial Module NicknameRegistry
         If rs.EOF Then
             rs.Close()
             rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+            If rs.EOF Then
+                ' not registered: no record to rename
+                rs.Close()
+                Exit Function
+            End If
             rs.Fields("Nickname").Value = Nickname
             ' add reset count
             On Error Resume Next
@@ -121,16 +126,20 @@ Partial Module NicknameRegistry
         If Len(info) > 500 Then
             info = Left(info, 500)
         End If
-        rs.Fields("info").Value = info
-        rs.Update()
+        If Not rs.EOF Then
+            rs.Fields("info").Value = info
+            rs.Update()
+        End If
         rs.Close()
         rs = Nothing
     End Sub
     Public Sub ClearUserValue(ByVal f_uin As String)
         Dim rs As New ADODB.Recordset
         rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        rs.Fields("info").Value = ""
-        rs.Update()
+        If Not rs.EOF Then
+            rs.Fields("info").Value = ""
+            rs.Update()
+        End If
         rs.Close()
         rs = Nothing
     End Sub
@@ -140,7 +149,7 @@ Partial Module NicknameRegistry
         Dim rs As New ADODB.Recordset
         rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         ReadUserLong = rs.Fields("rank").Value
-        If ReadUserLong = -2 Then ReadUserLong = ""
+        If ReadUserLong = -2 Then ReadUserLong = 0
         rs.Close()
         rs = Nothing
     End Function
@@ -164,6 +173,11 @@ Partial Module NicknameRegistry
         days = Int(days)
         If days < 0 Then days = 0
         If f_descr.Length > 255 Then f_descr = Left(f_descr, 255)
+        If rs.EOF Then
+            ' not registered: no record to ban
+            rs.Close()
+            Exit Sub
+        End If
         If days = 0 Then
             rs.Fields("lockreged").Value = False
         Else
@@ -224,8 +238,8 @@ Partial Module NicknameRegistry
         iDate = rs.Fields("lockdate").Value
         iLockmoder = ""
         iLockdesc = ""
-        If Not IsDBNull(rs.Fields("lockmoder")) Then iLockmoder = GetNickByUin(rs.Fields("lockmoder").Value)
-        If Not IsDBNull(rs.Fields("lockdesc")) Then iLockdesc = rs.Fields("lockdesc").Value
+        If Not IsDBNull(rs.Fields("lockmoder").Value) Then iLockmoder = GetNickByUin(rs.Fields("lockmoder").Value)
+        If Not IsDBNull(rs.Fields("lockdesc").Value) Then iLockdesc = rs.Fields("lockdesc").Value
         iDate = iDate.Date
         BuildUserSummary = My.Forms.ChatClientForm.TextBox1.Text + "·" & iDate & IIf(Not iLockmoder = "", "·" + My.Forms.ChatClientForm.TextBox4.Text & "·" & iLockmoder, "") & IIf(Not iLockdesc = "", "·" & My.Forms.ChatClientForm.TextBox2.Text + "·" & iLockdesc, "")
         rs.Close()
