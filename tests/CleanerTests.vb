@@ -12,18 +12,18 @@ Public Class CleanerTests
                 context.Response.Close()
             End Sub)
         Dim text As String = ""
-        Assert.True(c.MessageCleaner.FetchMessage("http://127.0.0.1:" & port & "/messages/1.3", text))
+        Assert.True(MessageCleaner.FetchMessage("http://127.0.0.1:" & port & "/messages/1.3", text))
         Assert.Equal("Вышла новая версия", text)
         serve.Wait()
         listener.Stop()
-        Assert.False(c.MessageCleaner.FetchMessage("http://127.0.0.1:" & port & "/messages/1.3", text))
+        Assert.False(MessageCleaner.FetchMessage("http://127.0.0.1:" & port & "/messages/1.3", text))
     End Sub
 
     <Fact> Sub SerialIsSplitIntoItsParts()
         Dim owner As String = "", issued As String = ""
-        Assert.Equal("123456", c.MessageCleaner.DecodeSerial("123456-Иван-2026-0000", owner, issued))
+        Assert.Equal("123456", MessageCleaner.DecodeSerial("123456-Иван-2026-0000", owner, issued))
         Assert.Equal("Иван", owner)
         Assert.Equal("2026", issued)
-        Assert.False(c.MessageCleaner.IsValidSerial("123456-Иван-2026"))
+        Assert.False(MessageCleaner.IsValidSerial("123456-Иван-2026"))
     End Sub
 End Class

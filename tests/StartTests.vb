@@ -63,7 +63,7 @@ Public Class StartTests
                 Dim dir As String = Chat.NewFolder()
                 write(dir, "run_lock.lock", "utf8")
                 IO.File.WriteAllBytes(dir & "/old.mdb", New Byte() {})
-                write(dir, "bazupgrade.bzp", "", "free_path" & c.MessageCleaner.EncryptText("пароль"), "111", "vik", "", "", "5", "60", "Злой", "30",
+                write(dir, "bazupgrade.bzp", "", "free_path" & MessageCleaner.EncryptText("пароль"), "111", "vik", "", "", "5", "60", "Злой", "30",
                       dir & "\old.mdb", "10", "20", "1", "0", "1", "0", "1", "0")
                 write(dir, "mysend.pre", Enumerable.Range(1, 19).Select(Function(i) "!к" & i).ToArray)
                 write(dir, "myusers.txt", "!погода", "текст", "погода.txt")

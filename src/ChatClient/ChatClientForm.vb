@@ -59,7 +59,7 @@ Namespace ChatClient
 
             If IO.File.Exists(StartupFolder & "run_lock.lock") Then
                 Dim l_content As String
-                l_content = c.MessageCleaner.ReadFileText(StartupFolder & "run_lock.lock")
+                l_content = MessageCleaner.ReadFileText(StartupFolder & "run_lock.lock")
                 Select Case LCase(l_content)
                     Case "utf8", "utf-8"
                         FileEncoding = System.Text.Encoding.UTF8
@@ -78,7 +78,7 @@ Namespace ChatClient
                 fread.ReadLine()
                 Dim temp_path_f As String = fread.ReadLine()
                 If Strings.Left(temp_path_f, 9) = "free_path" Then
-                    temp_path_f = c.MessageCleaner.DecryptText(Mid(temp_path_f, 10, temp_path_f.Length - 9))
+                    temp_path_f = MessageCleaner.DecryptText(Mid(temp_path_f, 10, temp_path_f.Length - 9))
                 End If
                 PasswordTextBox.Text = temp_path_f
                 text_admuin.Text = fread.ReadLine()
@@ -107,7 +107,7 @@ Namespace ChatClient
                 IO.File.Delete(StartupFolder & "bazupgrade.bzp")
             End If
             If text_BasePath.Text = "" And Not IO.File.Exists(StartupFolder & "chat.mdb") Then
-                IO.File.WriteAllBytes(StartupFolder & "chat.mdb", k.EmbeddedResources.EmptyDatabase)
+                IO.File.WriteAllBytes(StartupFolder & "chat.mdb", EmbeddedResources.EmptyDatabase)
                 Activate()
                 MsgBox("Распаковываем пустую базу данных... ", MsgBoxStyle.Information, "Первичный запуск")
             End If
@@ -271,7 +271,7 @@ Namespace ChatClient
             End If
 
             If IO.File.Exists(StartupFolder & "mys_k.dll") Then
-                loaded_key_text = c.MessageCleaner.ReadFileText(StartupFolder & "mys_k.dll")
+                loaded_key_text = MessageCleaner.ReadFileText(StartupFolder & "mys_k.dll")
                 NicknameRegistry.SetStoredValue("key", loaded_key_text)
                 IO.File.Delete(StartupFolder & "mys_k.dll")
             End If
@@ -383,7 +383,7 @@ Namespace ChatClient
 
             Dim onlin_ver As String = ""
 
-            If c.MessageCleaner.FetchMessage(UpdateMessageUrl, onlin_ver) And Not Command() = "" Then
+            If MessageCleaner.FetchMessage(UpdateMessageUrl, onlin_ver) And Not Command() = "" Then
                 If onlin_ver.Length <> 0 Then
                     Activate()
                     MsgBox(onlin_ver)
@@ -406,9 +406,9 @@ Namespace ChatClient
 
             If IO.File.Exists(StartupFolder & "costs.txt") Then
                 Dim orig_serial As String = Trim(IO.File.ReadAllText(StartupFolder & "costs.txt"))
-                If c.MessageCleaner.IsValidSerial(orig_serial) Then
+                If MessageCleaner.IsValidSerial(orig_serial) Then
                     Dim templs As String = ""
-                    RegisteredUin = c.MessageCleaner.DecodeSerial(orig_serial, templs, templs)
+                    RegisteredUin = MessageCleaner.DecodeSerial(orig_serial, templs, templs)
                     label_license.Text = msg_register_serial & RegisteredUin
                 Else
                     IO.File.Delete(StartupFolder & "costs.txt")

@@ -396,8 +396,8 @@ Partial Public Class OscConnection
 
 										MessText = MessText.Replace(vbNullChar, "")
 										If Len(MessText) = 0 Then Exit Sub
-										Global.c.MessageCleaner.KillHTML(MessText)
-										If LCase(Left(MessText, 6)) = "<html>" Then Global.c.MessageCleaner.KillHTML2(MessText)
+										MessageCleaner.KillHTML(MessText)
+										If LCase(Left(MessText, 6)) = "<html>" Then MessageCleaner.KillHTML2(MessText)
 
 										RaiseEvent ContactMessageReceived(incMSG, MessText)
 									End If
@@ -436,8 +436,8 @@ Partial Public Class OscConnection
 													Dim MessText As String = enc2.GetString(SubTLV.Value, 53, LENG - 1)
 													MessText = MessText.Replace(vbNullChar, "")
 													If Len(MessText) = 0 Then Exit Sub
-													Global.c.MessageCleaner.KillHTML(MessText)
-													If LCase(Left(MessText, 6)) = "<html>" Then Global.c.MessageCleaner.KillHTML2(MessText)
+													MessageCleaner.KillHTML(MessText)
+													If LCase(Left(MessText, 6)) = "<html>" Then MessageCleaner.KillHTML2(MessText)
 
 													RaiseEvent ContactMessageReceived(incMSG, MessText)
 												End If

@@ -11,7 +11,7 @@ Partial Module NicknameRegistry
             Exit Function
         Else
             rs.Close()
-            Nickname = c.MessageCleaner.adr(Nickname)
+            Nickname = MessageCleaner.adr(Nickname)
             StripForbiddenChars(Nickname)
             Nickname = Trim(Nickname)
             ' spaces can not be the first or last character
@@ -20,7 +20,7 @@ Partial Module NicknameRegistry
                 Exit Function
             End If
             ' same with system name ,no...no...no
-            If c.MessageCleaner.ady(Nickname) Then
+            If MessageCleaner.ady(Nickname) Then
                 LookupOrRegister = My.Forms.ChatClientForm.TextBox7.Text
                 Exit Function
             End If
@@ -72,14 +72,14 @@ Partial Module NicknameRegistry
         Dim rs As New ADODB.Recordset
         ' nickname reset ,not have same code with regist except that one
         ren = False
-        Nickname = c.MessageCleaner.adr(Nickname)
+        Nickname = MessageCleaner.adr(Nickname)
         StripForbiddenChars(Nickname)
         Nickname = Trim(Nickname)
         If UCase(Nickname) = "" Then
             RenameUser = My.Forms.ChatClientForm.TextBox3.Text
             Exit Function
         End If
-        If c.MessageCleaner.ady(Nickname) Then
+        If MessageCleaner.ady(Nickname) Then
             RenameUser = My.Forms.ChatClientForm.TextBox7.Text
             Exit Function
         End If
@@ -286,7 +286,7 @@ Partial Module NicknameRegistry
             Select Case ctl.GetType.ToString
                 Case "System.Windows.Forms.TextBox", "System.Windows.Forms.Label"
                     If ctl.Name = "win_num" Then
-                        SetStoredValue(ctl.Name.ToString, c.MessageCleaner.EncryptText(ctl.Text))
+                        SetStoredValue(ctl.Name.ToString, MessageCleaner.EncryptText(ctl.Text))
                     Else
                         SetStoredValue(ctl.Name.ToString, ctl.Text)
                     End If
@@ -305,7 +305,7 @@ Partial Module NicknameRegistry
                 Select Case ctl.GetType.ToString
                     Case "System.Windows.Forms.TextBox", "System.Windows.Forms.Label"
                         If ctl.Name = "win_num" Then
-                            ctl.Text = c.MessageCleaner.DecryptText(v)
+                            ctl.Text = MessageCleaner.DecryptText(v)
                         Else
                             ctl.Text = v
                         End If
@@ -362,7 +362,7 @@ Partial Module NicknameRegistry
         rs.Open("ryx", db, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         rs.AddNew()
         rs.Fields("f_uin").Value = My.Forms.ChatClientForm.text_UIN.Text
-        rs.Fields("Nickname").Value = c.MessageCleaner.SystemNames(0)
+        rs.Fields("Nickname").Value = MessageCleaner.SystemNames(0)
         rs.Fields("DateLogin").Value = Now
         rs.Fields("rank").Value = -2
         rs.Update()

@@ -1,4 +1,3 @@
-Namespace c
 ''' <summary>
 ''' Text helpers of the chat: HTML in messages, nicknames, the program's own encoded values,
 ''' files, the update message and the registration key.
@@ -80,4 +79,3 @@ Public Module MessageCleaner
         End Using
     End Function
 End Module
-End Namespace

@@ -1,4 +1,3 @@
-Namespace k
 Public Module EmbeddedResources
     ''' <summary>
     ''' The bytes of an empty database. For the engine behind ADODB here an empty file is an empty database.
@@ -9,4 +8,3 @@ Public Module EmbeddedResources
         End Get
     End Property
 End Module
-End Namespace
