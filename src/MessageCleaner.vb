@@ -18,13 +18,13 @@ Public Module MessageCleaner
     End Sub
 
     ''' <summary>The nickname cleaned of tags and line breaks</summary>
-    Public Function adr(ByVal text As String) As String
+    Public Function CleanNickname(ByVal text As String) As String
         KillHTML2(text)
         Return Replace(Replace(text, vbCr, ""), vbLf, "")
     End Function
 
     ''' <summary>True when the nickname is one of the chat's system names</summary>
-    Public Function ady(ByVal nick As String) As Boolean
+    Public Function IsSystemName(ByVal nick As String) As Boolean
         For Each name As String In SystemNames
             If String.Compare(Trim(nick), name, True) = 0 Then Return True
         Next

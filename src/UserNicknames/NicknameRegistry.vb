@@ -11,7 +11,7 @@ Partial Module NicknameRegistry
             Exit Function
         Else
             rs.Close()
-            Nickname = MessageCleaner.adr(Nickname)
+            Nickname = MessageCleaner.CleanNickname(Nickname)
             StripForbiddenChars(Nickname)
             Nickname = Trim(Nickname)
             ' spaces can not be the first or last character
@@ -20,7 +20,7 @@ Partial Module NicknameRegistry
                 Exit Function
             End If
             ' same with system name ,no...no...no
-            If MessageCleaner.ady(Nickname) Then
+            If MessageCleaner.IsSystemName(Nickname) Then
                 LookupOrRegister = My.Forms.ChatClientForm.TextBox7.Text
                 Exit Function
             End If
@@ -72,14 +72,14 @@ Partial Module NicknameRegistry
         Dim rs As New ADODB.Recordset
         ' nickname reset ,not have same code with regist except that one
         ren = False
-        Nickname = MessageCleaner.adr(Nickname)
+        Nickname = MessageCleaner.CleanNickname(Nickname)
         StripForbiddenChars(Nickname)
         Nickname = Trim(Nickname)
         If UCase(Nickname) = "" Then
             RenameUser = My.Forms.ChatClientForm.TextBox3.Text
             Exit Function
         End If
-        If MessageCleaner.ady(Nickname) Then
+        If MessageCleaner.IsSystemName(Nickname) Then
             RenameUser = My.Forms.ChatClientForm.TextBox7.Text
             Exit Function
         End If
