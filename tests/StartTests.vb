@@ -7,7 +7,7 @@ Public Class StartTests
                 Assert.True(IO.File.Exists(dir & "/chat.mdb"))
                 Assert.Equal("5", NicknameRegistry.GetStoredValue("db_version"))
                 Assert.True(NicknameRegistry.IsDatabaseAvailable())
-                Assert.Equal(100, NicknameRegistry.CountRecords())
+                Assert.Equal(100, NicknameRegistry.ReadGuessRange())
                 Assert.Equal({"Первичный запуск: OK"}, Chat.Shown)
                 Assert.True(form.Visible)
                 form.Close()

@@ -874,7 +874,7 @@ Namespace ChatClient
 
                 adoRS_member.Close()
 
-                Dim _uin_balance As Long = NicknameRegistry.ReadUserLong(_uin)
+                Dim _uin_balance As Long = NicknameRegistry.ReadUserRating(_uin)
                 NicknameRegistry.SetUserRating(_uin, _uin_balance - weapon_price)
             Catch ex As Exception
                 WriteTrace(ex.Message)

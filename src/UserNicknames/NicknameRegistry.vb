@@ -133,7 +133,7 @@ Partial Module NicknameRegistry
         rs.Close()
         rs = Nothing
     End Sub
-    Public Sub ClearUserValue(ByVal f_uin As String)
+    Public Sub ClearUserInfo(ByVal f_uin As String)
         Dim rs As New ADODB.Recordset
         rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If Not rs.EOF Then
@@ -143,13 +143,13 @@ Partial Module NicknameRegistry
         rs.Close()
         rs = Nothing
     End Sub
-    Public Function ReadUserLong(ByVal f_uin As String) As Long
+    Public Function ReadUserRating(ByVal f_uin As String) As Long
         ' get the rat from the db
         On Error Resume Next
         Dim rs As New ADODB.Recordset
         rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        ReadUserLong = rs.Fields("rank").Value
-        If ReadUserLong = -2 Then ReadUserLong = 0
+        ReadUserRating = rs.Fields("rank").Value
+        If ReadUserRating = -2 Then ReadUserRating = 0
         rs.Close()
         rs = Nothing
     End Function
@@ -190,25 +190,25 @@ Partial Module NicknameRegistry
         rs.Close()
         rs = Nothing
     End Sub
-    Public Function ReadUserFlag(ByVal f_uin As String) As Boolean
+    Public Function IsUserBanned(ByVal f_uin As String) As Boolean
         'get the f_uin is locked?
         On Error Resume Next
         Dim rs As New ADODB.Recordset
         rs.Open("select * from ryx where f_uin='" & Replace(f_uin, "'", "''") & "'", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        ReadUserFlag = rs.Fields("lockreged").Value
+        IsUserBanned = rs.Fields("lockreged").Value
         rs.Close()
         rs = Nothing
     End Function
-    Public Function CountRecords() As Long
+    Public Function ReadGuessRange() As Long
         'You can change the rule for guessnum ,ie the number's range
         On Error Resume Next
         Dim rs As New ADODB.Recordset
         rs.Open("select * from guess_num", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        CountRecords = rs.Fields("num").Value
+        ReadGuessRange = rs.Fields("num").Value
         rs.Close()
         rs = Nothing
     End Function
-    Public Sub ResetDailyRecords()
+    Public Sub LiftExpiredBans()
         Dim rs As New ADODB.Recordset
         Dim iNowTime As String
         iNowTime = Date.Now.Date.ToShortDateString
@@ -228,7 +228,7 @@ Partial Module NicknameRegistry
         rs.Close()
         rs = Nothing
     End Sub
-    Public Function BuildUserSummary(ByVal f_uin As String)
+    Public Function BuildBanNotice(ByVal f_uin As String)
         On Error Resume Next
         Dim rs As New ADODB.Recordset
         Dim iDate As Date
@@ -241,19 +241,19 @@ Partial Module NicknameRegistry
         If Not IsDBNull(rs.Fields("lockmoder").Value) Then iLockmoder = GetNickByUin(rs.Fields("lockmoder").Value)
         If Not IsDBNull(rs.Fields("lockdesc").Value) Then iLockdesc = rs.Fields("lockdesc").Value
         iDate = iDate.Date
-        BuildUserSummary = My.Forms.ChatClientForm.TextBox1.Text + "·" & iDate & IIf(Not iLockmoder = "", "·" + My.Forms.ChatClientForm.TextBox4.Text & "·" & iLockmoder, "") & IIf(Not iLockdesc = "", "·" & My.Forms.ChatClientForm.TextBox2.Text + "·" & iLockdesc, "")
+        BuildBanNotice = My.Forms.ChatClientForm.TextBox1.Text + "·" & iDate & IIf(Not iLockmoder = "", "·" + My.Forms.ChatClientForm.TextBox4.Text & "·" & iLockmoder, "") & IIf(Not iLockdesc = "", "·" & My.Forms.ChatClientForm.TextBox2.Text + "·" & iLockdesc, "")
         rs.Close()
         rs = Nothing
     End Function
-    Public Function BuildListing(ByVal leng As Integer) As String
+    Public Function BuildTopList(ByVal leng As Integer) As String
         On Error Resume Next
         Dim rs As New ADODB.Recordset
         Dim temp As Integer
         rs.Open("select * from ryx order by rank desc", My.Forms.ChatClientForm.Database, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         rs.MoveFirst()
-        BuildListing = My.Forms.ChatClientForm.TextBox50.Text & leng & "·" & My.Forms.ChatClientForm.TextBox49.Text & vbCrLf
+        BuildTopList = My.Forms.ChatClientForm.TextBox50.Text & leng & "·" & My.Forms.ChatClientForm.TextBox49.Text & vbCrLf
         For temp = 1 To leng
-            If rs.Fields("rank").Value <> 0 Then BuildListing = BuildListing & temp & ": " & rs.Fields("Nickname").Value & ":" & rs.Fields("rank").Value & vbCrLf
+            If rs.Fields("rank").Value <> 0 Then BuildTopList = BuildTopList & temp & ": " & rs.Fields("Nickname").Value & ":" & rs.Fields("rank").Value & vbCrLf
             rs.MoveNext()
         Next
         rs.Close()
