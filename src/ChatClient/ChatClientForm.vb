@@ -127,7 +127,7 @@ Namespace ChatClient
             LoadStyleSheet()
             If NicknameRegistry.IsDatabaseAvailable() Then
                 Dim adoRS As New Global.Data.RecordsetAccess(Database)
-                adoRS.Open2("SELECT * FROM `c_list`  WHERE 1 = 1 ", False)
+                adoRS.Open("SELECT * FROM `c_list`  WHERE 1 = 1 ", False)
                 While Not adoRS.EOF()
                     Dim c_nm As String = adoRS.GetField("cb_sender")
                     Dim c_uin As String = adoRS.GetField("cb_value")
@@ -143,7 +143,7 @@ Namespace ChatClient
                 End While
                 adoRS.Close()
 
-                adoRS.Open2("SELECT * FROM `c_cmds`", False)
+                adoRS.Open("SELECT * FROM `c_cmds`", False)
                 While Not adoRS.EOF()
                     Dim contact As ContactRecord
                     contact._nick = Trim(adoRS.GetField("nick"))
@@ -155,21 +155,21 @@ Namespace ChatClient
                 End While
                 adoRS.Close()
 
-                adoRS.Open2("SELECT * FROM `c_rooms`", False)
+                adoRS.Open("SELECT * FROM `c_rooms`", False)
                 While Not adoRS.EOF()
                     list_srooms.Items.Add(Trim(adoRS.GetField("room")))
                     adoRS.MoveNext()
                 End While
                 adoRS.Close()
 
-                adoRS.Open2("SELECT * FROM `c_moders`", False)
+                adoRS.Open("SELECT * FROM `c_moders`", False)
                 While Not adoRS.EOF()
                     Moderators.Add(Trim(adoRS.GetField("moder")))
                     adoRS.MoveNext()
                 End While
                 adoRS.Close()
 
-                adoRS.Open2("SELECT * FROM `c_votes` ORDER BY `vote_id`", False)
+                adoRS.Open("SELECT * FROM `c_votes` ORDER BY `vote_id`", False)
                 While Not adoRS.EOF()
                     list_votes.Items.Add(Trim(adoRS.GetField("vote_name")))
                     Counters.Add(CLng(adoRS.GetField("vote_count")))
@@ -439,7 +439,7 @@ Namespace ChatClient
             Dim adoRS As Global.Data.RecordsetAccess
             Database.Execute("DELETE FROM `c_cmds`")
             adoRS = New Global.Data.RecordsetAccess(Database)
-            adoRS.Open2("SELECT * FROM `c_cmds`", True)
+            adoRS.Open("SELECT * FROM `c_cmds`", True)
             For save_i = 0 To Contacts.Count - 1
                 adoRS.AddNew()
                 adoRS.SetField("nick", Contacts(CInt(save_i))._nick)
@@ -450,7 +450,7 @@ Namespace ChatClient
             adoRS.Close()
 
             Database.Execute("DELETE FROM `c_rooms`")
-            adoRS.Open2("SELECT * FROM `c_rooms`", True)
+            adoRS.Open("SELECT * FROM `c_rooms`", True)
             For save_i = 0 To list_srooms.Items.Count - 1
                 adoRS.AddNew()
                 adoRS.SetField("room", list_srooms.Items(CInt(save_i)))
@@ -459,7 +459,7 @@ Namespace ChatClient
             adoRS.Close()
 
             Database.Execute("DELETE FROM `c_moders`")
-            adoRS.Open2("SELECT * FROM `c_moders`", True)
+            adoRS.Open("SELECT * FROM `c_moders`", True)
             For save_i = 0 To Moderators.Count - 1
                 adoRS.AddNew()
                 adoRS.SetField("moder", Moderators(CInt(save_i)))
@@ -468,7 +468,7 @@ Namespace ChatClient
             adoRS.Close()
 
             Database.Execute("DELETE FROM `c_votes`")
-            adoRS.Open2("SELECT * FROM `c_votes`", True)
+            adoRS.Open("SELECT * FROM `c_votes`", True)
             For save_i = 0 To list_votes.Items.Count - 1
                 adoRS.AddNew()
                 adoRS.SetField("vote_id", save_i + 1)
@@ -581,7 +581,7 @@ Namespace ChatClient
         Private Sub LoadUsersFilter()
             list_users.Items.Clear()
             Dim adoRS As New Global.Data.RecordsetAccess(Database)
-            adoRS.Open2("SELECT * FROM `ryx` ORDER BY `Nickname`", False)
+            adoRS.Open("SELECT * FROM `ryx` ORDER BY `Nickname`", False)
             While Not adoRS.EOF()
                 Dim nick As String = Trim(adoRS.GetField("Nickname"))
                 If InStr(nick, text_users_filter.Text, CompareMethod.Text) > 0 And Not Moderators.Contains(nick) Then list_users.Items.Add(nick)
@@ -709,7 +709,7 @@ Namespace ChatClient
 #Region "NEW functions"
         Private Sub SetModerator(ByVal nick As String, ByVal moder As Boolean)
             Dim adoRS As New Global.Data.RecordsetAccess(Database)
-            adoRS.Open2("SELECT * FROM `c_list`  WHERE `cb_sender` = '" & Replace(nick, "'", "''") & "' ", True)
+            adoRS.Open("SELECT * FROM `c_list`  WHERE `cb_sender` = '" & Replace(nick, "'", "''") & "' ", True)
             If Not adoRS.EOF Then
                 adoRS.SetField("cb_moder", moder)
             End If

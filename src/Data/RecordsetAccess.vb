@@ -41,7 +41,7 @@ elo:    : GoTo ele
     ''' <param name="SQL_Statment">The SQL statment to be executed</param>
     ''' <param name="dynamic">Does the recordset contain editable fields?</param>
     ''' <returns>True if successful</returns>
-    Public Function Open2(ByVal SQL_Statment As String, Optional ByVal dynamic As Boolean = False) As Boolean
+    Public Function Open(ByVal SQL_Statment As String, Optional ByVal dynamic As Boolean = False) As Boolean
         On Error GoTo elo
 
         If dynamic = False Then
@@ -74,7 +74,7 @@ elo:    : GoTo ele
     ''' <returns>True if successful</returns>
     ''' <remarks>Depending on what value is set for the length sent to
     ''' the function it will either move forward or backward within the recordset.</remarks>
-    Public Function Move2(ByVal Offset As Long) As Boolean
+    Public Function Move(ByVal Offset As Long) As Boolean
         On Error GoTo elo
         Records.Move(CInt(Offset))
         Return True
