@@ -11,7 +11,7 @@ Namespace ChatClient
         Public IsDemoMode As Boolean = False
         Private city_name As String = "        "
         Private rekl_delim As String = "        "
-        Private Const User_Counts = 30
+        Private Const Last_Room_Message = 30
         Dim chatter_last_param_sended As String
         Public Moderators As List(Of String) = New List(Of String)
         Dim temp_tim As Integer
@@ -31,7 +31,7 @@ Namespace ChatClient
         Const CHATTER_COUNT_WAITED = 200
         Private list_rooms_chats As New List(Of ChatRoom)
         Public Requests As New List(Of ChatRequest)
-        Private chatter_msgs(200) As OutgoingMessage
+        Private chatter_msgs(CHATTER_COUNT_WAITED) As OutgoingMessage
         Private chatter_time_on As System.TimeSpan
         Private CHATTER_TIMER_ONLINE_beg As Long
         Private chatter_last_online_sends As Long
@@ -643,7 +643,7 @@ Namespace ChatClient
         End Sub
 
         Private Function GetLastRoomMessage(ByVal room As Integer) As String
-            Dim last As RoomMessage = list_rooms_chats(room)._messages(User_Counts)
+            Dim last As RoomMessage = list_rooms_chats(room)._messages(Last_Room_Message)
             If last._text = "" Then Return ""
             Return NicknameRegistry.GetNickByUin(last._uin) & ": " & last._text
         End Function
@@ -732,12 +732,12 @@ Namespace ChatClient
             Dim sended_now As UShort = 0
             Dim if_sended_i As UShort
 
-            For if_sended_i = 1 To 200
+            For if_sended_i = 1 To CHATTER_COUNT_WAITED
                 If chatter_msgs(if_sended_i)._uin <> "" Then
                     sended_now = sended_now + 1
                 End If
             Next
-            Return CByte(sended_now * 100 / 200)
+            Return CByte(sended_now * 100 / CHATTER_COUNT_WAITED)
 
         End Function
 
@@ -751,15 +751,15 @@ Namespace ChatClient
 
         Private Sub AddRoomMessage(ByVal _rid As Integer, ByVal _msg As String, ByVal _uin As String)
             Dim ir As Integer
-            For ir = 0 To 29
+            For ir = 0 To Last_Room_Message - 1
                 list_rooms_chats(_rid)._messages(ir) = list_rooms_chats(_rid)._messages(ir + 1)
             Next
             Dim MSGx As RoomMessage
-            MSGx._messageId = list_rooms_chats(_rid)._messages(User_Counts)._messageId + 1
+            MSGx._messageId = list_rooms_chats(_rid)._messages(Last_Room_Message)._messageId + 1
             MSGx._timestamp = Date.Now
             MSGx._text = _msg
             MSGx._uin = _uin
-            list_rooms_chats(_rid)._messages(User_Counts) = MSGx
+            list_rooms_chats(_rid)._messages(Last_Room_Message) = MSGx
         End Sub
 
 #End Region
@@ -911,7 +911,7 @@ Namespace ChatClient
 
             Public Sub New(ByVal _name As String, ByVal _fixed As Boolean)
                 Me._name = _name
-                ReDim _messages(30)
+                ReDim _messages(Last_Room_Message)
                 _isFixed = _fixed
 
             End Sub
