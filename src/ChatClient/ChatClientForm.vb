@@ -543,7 +543,6 @@ Namespace ChatClient
         End Sub
 
         Private Function GetStatusByName(ByVal txt As String) As Global.IcqClient.OscConnection.UserStatus
-            Dim status As Global.IcqClient.OscConnection.UserStatus
             Select Case txt
                 Case "В сети"
                     Return Global.IcqClient.OscConnection.UserStatus.Online
@@ -568,7 +567,7 @@ Namespace ChatClient
                 Case "Не беспокоить"
                     Return Global.IcqClient.OscConnection.UserStatus.DoNotDisturb
             End Select
-            Return status
+            Return Global.IcqClient.OscConnection.UserStatus.Online
         End Function
 #End Region
 
