@@ -44,7 +44,7 @@ Partial Public Class OscConnection
 		Public Data() As Byte
 
 		Sub New(ByRef INdata() As Byte, ByVal start As Integer, ByVal l As Integer, ByVal ft As Byte)
-			Dim chan1_4 As Boolean = IIf(ft <> 2, True, False)
+			Dim chan1_4 As Boolean = ft <> 2
 
 			Me.Family = OscConnection.ReadUInt16(INdata, 0 + start)
 			Me.Subtype = OscConnection.ReadUInt16(INdata, 2 + start)

@@ -303,7 +303,7 @@ Partial Public Class OscConnection
 						'cookie
 						If ITLV.Type = &H6 Then
 							Me.Cookie = ITLV.Value
-							Dim ServerItems() As String = tempServer.Split(CChar(":"))
+							Dim ServerItems() As String = tempServer.Split(":"c)
 							Me.StatusText = ""
 
 							Me.Dispose()
@@ -345,7 +345,6 @@ Partial Public Class OscConnection
 				End If
 
 				If flap.Snac.Family = 21 And flap.Snac.Subtype = 3 Then
-					Dim LongIn As Long = 65535
 					For i As Long = LBound(flap.Snac.Data) To UBound(flap.Snac.Data) - 5
 						If flap.Snac.Data(i) = &H0 And flap.Snac.Data(i + 1) = &HA Then
 							If flap.Snac.Data(i + 4) = &H0 Then
@@ -388,8 +387,7 @@ Partial Public Class OscConnection
 											Case 2
 												MessText = Encoding.BigEndianUnicode.GetString(ParsedFromByte, 0, ParsedFromByte.Length)
 											Case 3
-												Dim ic9 As Encoding = Encoding.GetEncoding(1251)
-												MessText = ic9.GetString(ParsedFromByte, 0, ParsedFromByte.Length)
+												MessText = Encoding.GetEncoding(1251).GetString(ParsedFromByte, 0, ParsedFromByte.Length)
 											Case 0
 												MessText = Encoding.GetEncoding(1251).GetString(ParsedFromByte, 0, ParsedFromByte.Length)
 										End Select
@@ -432,8 +430,7 @@ Partial Public Class OscConnection
 												Dim c As Byte = SubTLV.Value(46)
 												Dim LENG As UInt16 = ReadUInt16(SubTLV.Value, 50)
 												If d = &H1 And c = 0 Then
-													Dim enc2 As Encoding = Encoding.UTF8
-													Dim MessText As String = enc2.GetString(SubTLV.Value, 53, LENG - 1)
+													Dim MessText As String = Encoding.UTF8.GetString(SubTLV.Value, 53, LENG - 1)
 													MessText = MessText.Replace(vbNullChar, "")
 													If Len(MessText) = 0 Then Exit Sub
 													MessageCleaner.KillHTML(MessText)
@@ -469,7 +466,7 @@ Partial Public Class OscConnection
 #Region "''' Flaps & TLVs - connection, message and other stuff '''"
 
 	Private Function SendFLAP_Hello() As FlapPacket
-		seq = Int(10)
+		seq = 10
 		Dim tmp As FlapPacket
 		tmp.StartMarker = &H2A
 		tmp.Channel = 1
@@ -536,7 +533,6 @@ Partial Public Class OscConnection
 		tmp.Snac.RequestId = 0
 
 		Dim hash() As Byte
-		Dim passHash As String
 		Dim hasher As MD5CryptoServiceProvider
 		Dim tlvData As New List(Of Byte)
 		Dim item As New Tlv
@@ -544,10 +540,9 @@ Partial Public Class OscConnection
 		item.SetStringValue(1, loginUin)
 		tlvData.AddRange(item.GetDATA)
 		hasher = New MD5CryptoServiceProvider
-		passHash = Convert.ToBase64String(hasher.ComputeHash(Encoding.ASCII.GetBytes(pass)))
 		hashData = New List(Of Byte)
 		hashData.AddRange(Encoding.ASCII.GetBytes(Me.KEY))
-		hashData.AddRange(Convert.FromBase64String(passHash))
+		hashData.AddRange(hasher.ComputeHash(Encoding.ASCII.GetBytes(pass)))
 		hashData.AddRange(Encoding.ASCII.GetBytes(CLIENT_ID))
 		hash = hasher.ComputeHash(hashData.ToArray)
 		item.Type = 37
