@@ -286,13 +286,13 @@ Partial Module NicknameRegistry
             Select Case ctl.GetType.ToString
                 Case "System.Windows.Forms.TextBox", "System.Windows.Forms.Label"
                     If ctl.Name = "win_num" Then
-                        SetStoredValue(ctl.Name.ToString, MessageCleaner.EncryptText(ctl.Text))
+                        SetStoredValue(ctl.Name, MessageCleaner.EncryptText(ctl.Text))
                     Else
-                        SetStoredValue(ctl.Name.ToString, ctl.Text)
+                        SetStoredValue(ctl.Name, ctl.Text)
                     End If
                 Case "System.Windows.Forms.CheckBox"
                     cx = ctl
-                    SetStoredValue(cx.Name.ToString, cx.Checked)
+                    SetStoredValue(cx.Name, cx.Checked)
             End Select
         Next
     End Sub
